@@ -255,6 +255,39 @@ internal partial class Module
     [MethodImpl(MethodImplOptions.PreserveSig|MethodImplOptions.Unmanaged)]
     public unsafe extern static int UnmanagedRoutine7(void* p0, uint p1, void* p2);
 
+    [MethodImpl(MethodImplOptions.PreserveSig|MethodImplOptions.Unmanaged)]
+    public unsafe extern static void jk(CExpGolomb* p0);
+
+    [MethodImpl(MethodImplOptions.PreserveSig|MethodImplOptions.Unmanaged)]
+    public unsafe extern static int jl(CExpGolomb* p0, int p1);
+
+    [MethodImpl(MethodImplOptions.PreserveSig|MethodImplOptions.Unmanaged)]
+    public unsafe extern static void lf(CMP4Filter* p0, tAtom* p1, uint p2);
+
+    [MethodImpl(MethodImplOptions.PreserveSig|MethodImplOptions.Unmanaged)]
+    public unsafe extern static void og(CMP4InputPin* p0, uint p1, uint p2, byte* p3);
+
+    [MethodImpl(MethodImplOptions.PreserveSig|MethodImplOptions.Unmanaged)]
+    public unsafe extern static CMP4Filter* mj(CMP4Filter* p0, IUnknown* p1, int* p2);
+
+    [MethodImpl(MethodImplOptions.PreserveSig|MethodImplOptions.Unmanaged)]
+    public unsafe extern static int nc(CMP4Filter* p0, long p1);
+
+    [MethodImpl(MethodImplOptions.PreserveSig|MethodImplOptions.Unmanaged)]
+    public unsafe extern static void mx(CMP4Filter* p0);
+
+    [MethodImpl(MethodImplOptions.PreserveSig|MethodImplOptions.Unmanaged)]
+    public unsafe extern static void mv(CMP4Filter* p0);
+
+    [MethodImpl(MethodImplOptions.PreserveSig|MethodImplOptions.Unmanaged)]
+    public unsafe extern static void op(CMP4InputPin* p0);
+
+    [MethodImpl(MethodImplOptions.PreserveSig|MethodImplOptions.Unmanaged)]
+    public unsafe extern static void os(CMP4InputPin* p0);
+
+    [MethodImpl(MethodImplOptions.PreserveSig|MethodImplOptions.Unmanaged)]
+    public extern static void ka(int p0);
+
     /// <summary>
     /// Only failing HRESULTs (negative values) throw. S_FALSE and other success codes pass through.
     /// </summary>

@@ -580,4 +580,70 @@ internal partial class Module
         void* p0,
         uint p1,
         void* p2);
+
+    [System.Runtime.CompilerServices.MethodImpl(System.Runtime.CompilerServices.MethodImplOptions.Unmanaged | System.Runtime.CompilerServices.MethodImplOptions.PreserveSig)]
+    [System.Security.SuppressUnmanagedCodeSecurity()]
+    public static unsafe extern void CExpGolomb_LoadNextByte(
+        CExpGolomb* p0);
+
+    [System.Runtime.CompilerServices.MethodImpl(System.Runtime.CompilerServices.MethodImplOptions.Unmanaged | System.Runtime.CompilerServices.MethodImplOptions.PreserveSig)]
+    [System.Security.SuppressUnmanagedCodeSecurity()]
+    public static unsafe extern uint CExpGolomb_ReadBits(
+        CExpGolomb* p0,
+        byte p1);
+
+    [System.Runtime.CompilerServices.MethodImpl(System.Runtime.CompilerServices.MethodImplOptions.Unmanaged | System.Runtime.CompilerServices.MethodImplOptions.PreserveSig)]
+    [System.Security.SuppressUnmanagedCodeSecurity()]
+    public static unsafe extern CSplitterFilter* CSplitterFilter_Construct(
+        CSplitterFilter* p0,
+        IUnknown* p1,
+        int* p2);
+
+    [System.Runtime.CompilerServices.MethodImpl(System.Runtime.CompilerServices.MethodImplOptions.Unmanaged | System.Runtime.CompilerServices.MethodImplOptions.PreserveSig)]
+    [System.Security.SuppressUnmanagedCodeSecurity()]
+    public static unsafe extern void CSplitterFilter_ParseFile(
+        CSplitterFilter* p0);
+
+    [System.Runtime.CompilerServices.MethodImpl(System.Runtime.CompilerServices.MethodImplOptions.Unmanaged | System.Runtime.CompilerServices.MethodImplOptions.PreserveSig)]
+    [System.Security.SuppressUnmanagedCodeSecurity()]
+    public static unsafe extern void CSplitterFilter_DeliverEndOfStream(
+        CSplitterFilter* p0);
+
+    [System.Runtime.CompilerServices.MethodImpl(System.Runtime.CompilerServices.MethodImplOptions.Unmanaged | System.Runtime.CompilerServices.MethodImplOptions.PreserveSig)]
+    [System.Security.SuppressUnmanagedCodeSecurity()]
+    public static unsafe extern void CSplitterInputPin_Exit(
+        CSplitterInputPin* p0);
+
+    [System.Runtime.CompilerServices.MethodImpl(System.Runtime.CompilerServices.MethodImplOptions.Unmanaged | System.Runtime.CompilerServices.MethodImplOptions.PreserveSig)]
+    [System.Security.SuppressUnmanagedCodeSecurity()]
+    public static extern void AtlThrow(
+        int p0);
+
+    [System.Runtime.CompilerServices.MethodImpl(System.Runtime.CompilerServices.MethodImplOptions.Unmanaged | System.Runtime.CompilerServices.MethodImplOptions.PreserveSig)]
+    [System.Security.SuppressUnmanagedCodeSecurity()]
+    public static unsafe extern std.basic_string* String_Assign(
+        std.basic_string* p0,
+        sbyte* p1,
+        uint p2);
+
+    [System.Runtime.CompilerServices.MethodImpl(System.Runtime.CompilerServices.MethodImplOptions.Unmanaged | System.Runtime.CompilerServices.MethodImplOptions.PreserveSig)]
+    [System.Security.SuppressUnmanagedCodeSecurity()]
+    public static unsafe extern std.basic_string* String_Assign(
+        std.basic_string* p0,
+        std.basic_string* p1,
+        uint p2,
+        uint p3);
+
+    [System.Runtime.CompilerServices.MethodImpl(System.Runtime.CompilerServices.MethodImplOptions.Unmanaged | System.Runtime.CompilerServices.MethodImplOptions.PreserveSig)]
+    [System.Security.SuppressUnmanagedCodeSecurity()]
+    public static unsafe extern void UIntVector_Xlen(
+        std.UIntVector* p0);
+
+    [System.Runtime.CompilerServices.MethodImpl(System.Runtime.CompilerServices.MethodImplOptions.Unmanaged | System.Runtime.CompilerServices.MethodImplOptions.PreserveSig)]
+    [System.Security.SuppressUnmanagedCodeSecurity()]
+    public static unsafe extern void ULongVector_Xlen(
+        std.ULongVector* p0);
+
+    // Native global of the filter DLL: the buffer that decExpGol reads.
+    public static unsafe byte* Buffer;
 }

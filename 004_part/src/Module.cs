@@ -354,6 +354,60 @@ internal partial class Module
 	[SuppressUnmanagedCodeSecurity]
 	public unsafe static extern int NativeDllEntry(void* instance, uint reason, void* reserved);
 
+	[MethodImpl(MethodImplOptions.PreserveSig | MethodImplOptions.Unmanaged)]
+	[SuppressUnmanagedCodeSecurity]
+	public unsafe static extern CSplitterFilter* ja(CSplitterFilter* filter, IUnknown* outer, int* hr);
+
+	[MethodImpl(MethodImplOptions.PreserveSig | MethodImplOptions.Unmanaged)]
+	[SuppressUnmanagedCodeSecurity]
+	public unsafe static extern void js(CSplitterFilter* filter);
+
+	[MethodImpl(MethodImplOptions.PreserveSig | MethodImplOptions.Unmanaged)]
+	[SuppressUnmanagedCodeSecurity]
+	public unsafe static extern void hg(CSplitterFilter* filter);
+
+	[MethodImpl(MethodImplOptions.PreserveSig | MethodImplOptions.Unmanaged)]
+	[SuppressUnmanagedCodeSecurity]
+	public unsafe static extern void hc(CSplitterFilter* filter);
+
+	[MethodImpl(MethodImplOptions.PreserveSig | MethodImplOptions.Unmanaged)]
+	[SuppressUnmanagedCodeSecurity]
+	public unsafe static extern void jt(CSplitterFilter* filter);
+
+	[MethodImpl(MethodImplOptions.PreserveSig | MethodImplOptions.Unmanaged)]
+	[SuppressUnmanagedCodeSecurity]
+	public unsafe static extern int iz(CSplitterFilter* filter, uint request);
+
+	[MethodImpl(MethodImplOptions.PreserveSig | MethodImplOptions.Unmanaged)]
+	[SuppressUnmanagedCodeSecurity]
+	public unsafe static extern void jn(CSplitterFilter* filter);
+
+	[MethodImpl(MethodImplOptions.PreserveSig | MethodImplOptions.Unmanaged)]
+	[SuppressUnmanagedCodeSecurity]
+	public unsafe static extern uint getVideoTS(byte* samBuff, uint sam_len, byte* tsBuff, uint sam_CTS);
+
+	[MethodImpl(MethodImplOptions.PreserveSig | MethodImplOptions.Unmanaged)]
+	[SuppressUnmanagedCodeSecurity]
+	public unsafe static extern uint getAudioTS(byte* samBuff, uint sam_len, byte* tsBuff, uint sam_CTS);
+
+	[MethodImpl(MethodImplOptions.PreserveSig | MethodImplOptions.Unmanaged)]
+	[SuppressUnmanagedCodeSecurity]
+	public unsafe static extern uint getPrvDataTS(byte* samBuff, uint sam_len, byte* tsBuff, uint sam_CTS);
+
+	[MethodImpl(MethodImplOptions.PreserveSig | MethodImplOptions.Unmanaged)]
+	[SuppressUnmanagedCodeSecurity]
+	public static extern void WriteErrorNo(uint errorNo);
+
+	// Native globals of the filter DLL: the buffer that decExpGol reads, and the MPEG-TS record
+	// file with its packet buffer.
+	public unsafe static byte* Buffer;
+
+	public unsafe static _iobuf* pfmpg;
+
+	public static uint TSBuffSize;
+
+	public unsafe static byte* pTSBuff;
+
 	[SpecialName]
 	public static unsafe CExpGolomb* ExpGolombConstructor(CExpGolomb* expGolomb)
 	{
@@ -433,6 +487,11 @@ internal partial class Module
 		*pBit = (ushort)(bitIndex + 65535);
 		if (((*(byte*)((long)(*pByte) + (long)Buffer) >> bitIndex) & 1) != 0)
 		{
+			if (*pBit > 7)
+			{
+				*pBit = 7;
+				*pByte = (ushort)(*pByte + 1);
+			}
 			return 0;
 		}
 		do

@@ -1,0 +1,9 @@
+#!/usr/bin/env bash
+# Builds the solution and runs every test assembly under Mono, inside a virtual display.
+set -euo pipefail
+cd "$(dirname "$0")"
+export MONO_IOMAP=all
+dotnet build SmartPlayer.sln -nologo -v q
+packages=$(dotnet nuget locals global-packages --list | sed 's/^global-packages: //')
+runner="$packages/xunit.runner.console/2.9.3/tools/net48/xunit.console.exe"
+xvfb-run -a mono "$runner" tests/*/bin/Debug/net48/*.Tests.dll -parallel none
