@@ -1,0 +1,204 @@
+Imports Microsoft.Win32
+Imports SmartPlayer
+
+''' <summary>The main window and the playlist, as the program joins them, through the stand-in graph.</summary>
+Public Class PlayerTests
+    Implements IDisposable
+
+    Private m_Player As frmSmartPlayer
+
+    Private Shared Function Key() As RegistryKey
+        Return Registry.CurrentUser.CreateSubKey("Software\ZaldeTix\SmartCapture\1.0")
+    End Function
+
+    Private Function Player() As frmSmartPlayer
+        If m_Player Is Nothing Then
+            Ui.Run(Sub()
+                       m_Player = New frmSmartPlayer()
+                       m_Player.Show()
+                   End Sub)
+        End If
+        Return m_Player
+    End Function
+
+    Public Sub Dispose() Implements IDisposable.Dispose
+        If m_Player IsNot Nothing Then Ui.Run(Sub() m_Player.Close())
+    End Sub
+
+    ''' <summary>Calls one of a form's own event handlers, as the form's event would.</summary>
+    Private Shared Sub Handle(ByVal form As Object, ByVal handler As String, ByVal e As EventArgs)
+        form.GetType().GetMethod(handler, Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(form, {form, e})
+    End Sub
+
+    ''' <summary>Puts files in the playlist and plays the first by double-click.</summary>
+    Private Sub PlayList(ByVal ParamArray files As String())
+        Ui.Run(Sub()
+                   Player().m_frmList.Add(files)
+                   Player().m_frmList.lstFiles.SelectedIndex = 0
+                   Player().m_frmList.lstFiles_DoubleClick(Player().m_frmList.lstFiles, EventArgs.Empty)
+               End Sub)
+    End Sub
+
+    Private Function Volume() As Integer
+        Return CType(Player().m_FGM.m_objMediaControl, QuartzTypeLib.IBasicAudio).Volume
+    End Function
+
+    <Fact>
+    Public Sub StartSetsRegistryDefaultsAndDocksThePlayList()
+        Key().DeleteValue("OutputPath", False)
+        Key().SetValue("ErrorNo", 5)
+        Dim messages As List(Of String) = Ui.Run(Sub() Player())
+        Assert.Contains(messages, Function(m) m.StartsWith("Recorded files will be stored in C:\Temp."))
+        Assert.Equal("C:\Temp\", Key().GetValue("OutputPath"))
+        Assert.Equal(0, CInt(Key().GetValue("ErrorNo")))
+        Ui.Run(Sub()
+                   Assert.True(Player().m_frmList.Visible)
+                   Assert.Equal(Player().Left + Player().Width, Player().m_frmList.Left)
+                   Assert.Equal(Player().Top, Player().m_frmList.Top)
+                   Assert.False(Player().btnPlay.Enabled)
+                   Assert.Equal("Ready to open File or SmartCapture...", Player().StatusBar1.Text)
+               End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub DoubleClickPlaysThenPausePlayAndStopRewinds()
+        PlayList(WriteWav("first.wav", 3), WriteWav("second.wav", 3))
+        Ui.Run(Sub()
+                   Assert.Equal("Pause", Player().btnPlay.Text)
+                   Assert.True(Player().filePlayingInSP)
+                   Assert.Equal(FilterGraphManager.GraphState.StateRunning, Player().m_FGM.GetGraphState())
+                   Player().btnPlay_Click(Nothing, EventArgs.Empty)
+                   Assert.Equal("Play", Player().btnPlay.Text)
+                   Assert.Equal(FilterGraphManager.GraphState.StatePaused, Player().m_FGM.GetGraphState())
+                   Player().btnPlay_Click(Nothing, EventArgs.Empty)
+                   Assert.Equal("Pause", Player().btnPlay.Text)
+               End Sub)
+        Assert.True(Ui.WaitFor(Function() Player().lblTime.Text = "00:01 / 00:03"))
+        Ui.Run(Sub()
+                   Player().btnStop_Click(Nothing, EventArgs.Empty)
+                   Assert.Equal(0L, Player().m_FGM.GetCurrentPos())
+                   Assert.Equal("Play", Player().btnPlay.Text)
+                   Assert.False(Player().btnStop.Enabled)
+                   Assert.False(Player().filePlayingInSP)
+               End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub EndOfFilePlaysTheNextAndStopsAtTheEndOfTheList()
+        PlayList(WriteWav("one.wav", 1), WriteWav("two.wav", 1))
+        Assert.True(Ui.WaitFor(Function() Player().m_frmList.m_iNextFileIndex = 1 AndAlso Player().btnPlay.Text = "Pause"))
+        Assert.True(Ui.WaitFor(Function() Player().btnPlay.Text = "Play"))
+        Ui.Run(Sub()
+                   Assert.Equal(1, Player().m_frmList.m_iNextFileIndex)
+                   Assert.False(Player().filePlayingInSP)
+                   Assert.Equal("Ready to open File or SmartCapture...", Player().StatusBar1.Text)
+               End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub RepeatWrapsToTheFirstEntry()
+        Ui.Run(Sub() Player().m_frmList.chkRepeat.Checked = True)
+        PlayList(WriteWav("one.wav", 1), WriteWav("two.wav", 1))
+        Assert.True(Ui.WaitFor(Function() Player().m_frmList.m_iNextFileIndex = 1))
+        Assert.True(Ui.WaitFor(Function() Player().m_frmList.m_iNextFileIndex = 0 AndAlso Player().btnPlay.Text = "Pause"))
+        Ui.Run(Sub() Assert.Equal({0}, Player().m_frmList.lstFiles.SelectedIndices.Cast(Of Integer)().ToArray()))
+    End Sub
+
+    <Fact>
+    Public Sub RemoveNeedsASelectionAndRemoveAllEmptiesTheList()
+        Dim messages As List(Of String) = Ui.Run(Sub()
+                                                     Player().m_frmList.Add({"/a/one.wav", "/a/two.wav"})
+                                                     Player().m_frmList.btnRemove.PerformClick()
+                                                 End Sub)
+        Assert.Equal({"select the file to be deleted"}, messages)
+        Ui.Run(Sub()
+                   Assert.Equal(2, Player().m_frmList.lstFiles.Items.Count)
+                   Player().m_frmList.lstFiles.SelectedIndex = 1
+                   Player().m_frmList.btnRemove.PerformClick()
+                   Assert.Equal({"/a/one.wav"}, Player().m_frmList.lstHide.Items.Cast(Of String)().ToArray())
+                   Player().m_frmList.btnRemoveAll.PerformClick()
+                   Assert.Equal(0, Player().m_frmList.lstFiles.Items.Count)
+                   Assert.Equal(0, Player().m_frmList.lstHide.Items.Count)
+               End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub PlayListKeysMuteAndSwitchFullScreen()
+        PlayList(WriteWav("keys.wav", 3))
+        Ui.Run(Sub()
+                   Dim list As frmList = Player().m_frmList
+                   Assert.Equal(0, Volume())
+                   Handle(list, "frmList_KeyDown", New KeyEventArgs(Keys.Back))
+                   Assert.Equal(-10000, Volume())
+                   Assert.Equal("Unmute", Player().btnMute.Text)
+                   Player().btnMute_Click(Nothing, EventArgs.Empty)
+                   Assert.Equal(0, Volume())
+                   Handle(list, "frmList_KeyDown", New KeyEventArgs(Keys.Enter Or Keys.Alt))
+                   Assert.Equal(-1, Player().m_pVideoWindow.FullScreenMode)
+                   Handle(list, "frmList_KeyDown", New KeyEventArgs(Keys.Escape))
+                   Assert.Equal(0, Player().m_pVideoWindow.FullScreenMode)
+                   Handle(list, "frmList_KeyDown", New KeyEventArgs(Keys.P))
+                   Assert.Equal("Play", Player().btnPlay.Text)
+               End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub PreviewShowsBitRatesAndMetadataAndStops()
+        Ui.Run(Sub() Player())
+        Key().SetValue("VideoBytesReceived", 250000)
+        Key().SetValue("AudioBytesReceived", 16000)
+        Key().SetValue("MetaData", "Camera 1")
+        Key().SetValue("isMetaData", "Yes")
+        Ui.Run(Sub() Player().btnPreview_Click(Nothing, EventArgs.Empty))
+        Assert.True(Ui.WaitFor(Function() Player().lblVideoBitRate.Text = "Video: 2000 Kbps"))
+        Ui.Run(Sub()
+                   Assert.Equal("Stop", Player().btnPreview.Text)
+                   Assert.True(Player().lblVideoBitRate.Visible)
+                   Assert.Equal("Audio: 128 Kbps", Player().lblAudioBitRate.Text)
+                   Dim overlay As frmVideoOverlay = Application.OpenForms.OfType(Of frmVideoOverlay)().Single()
+                   Assert.True(overlay.Visible)
+                   Assert.Equal("Camera 1", overlay.lblMetadata.Text)
+                   Player().btnPreview_Click(Nothing, EventArgs.Empty)
+                   Assert.Equal("Preview", Player().btnPreview.Text)
+                   Assert.False(Player().lblVideoBitRate.Visible)
+                   Assert.Null(Player().m_FGM.m_objMediaControl)
+                   Assert.False(overlay.Visible)
+               End Sub)
+        Key().SetValue("isMetaData", "No")
+    End Sub
+
+    <Fact>
+    Public Sub DeviceErrorDuringPreviewStopsItWithItsMessage()
+        Ui.Run(Sub() Player().btnPreview_Click(Nothing, EventArgs.Empty))
+        Key().SetValue("ErrorNo", 2)
+        Assert.True(Ui.WaitFor(Function() Player().btnPreview.Text = "Preview"))
+        Assert.True(Ui.WaitFor(Function() Ui.Messages.Count > 0))
+        Assert.Equal({"SmartCapture device disconnected. Please check SmartCapture connection."}, Ui.Messages)
+    End Sub
+
+    <Fact>
+    Public Sub RecordNamesItsFileInAFolderThatExists()
+        Key().SetValue("OutputPath", Folder & "/")
+        Ui.Run(Sub() Player().btnRecord_Click(Nothing, EventArgs.Empty))
+        Assert.Equal("Yes", Key().GetValue("IsOutputFile"))
+        Dim file As String = CStr(Key().GetValue("OutputFile"))
+        Assert.Matches("^[A-Z][a-z]{2}\d{4}-\d{6}(AM|PM)\.mp4$", file)
+        Ui.Run(Sub()
+                   Assert.Equal("Stop", Player().btnRecord.Text)
+                   Assert.Equal("Recording " & file, Player().StatusBar1.Text)
+                   Player().btnRecord_Click(Nothing, EventArgs.Empty)
+                   Assert.Equal("Record", Player().btnRecord.Text)
+               End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub RecordIntoAMissingFolderTellsTheUserAndStartsNothing()
+        Key().SetValue("OutputPath", Folder & "/missing/")
+        Dim messages As List(Of String) = Ui.Run(Sub() Player().btnRecord_Click(Nothing, EventArgs.Empty))
+        Assert.Equal({Folder & "/missing - path not found" & vbCrLf & "Please set target directory in Tools -> Options"}, messages)
+        Ui.Run(Sub()
+                   Assert.Equal("Record", Player().btnRecord.Text)
+                   Assert.Null(Player().m_FGM.m_objMediaControl)
+               End Sub)
+    End Sub
+End Class
