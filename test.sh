@@ -11,4 +11,4 @@ runner="$packages/xunit.runner.console/2.9.3/tools/net48/xunit.console.exe"
 # working folder: the tests get a fresh one of each.
 export HOME=$(mktemp -d)
 cd "$HOME"
-xvfb-run -a mono "$runner" "$root"/tests/*/bin/Debug/net48/*.Tests.dll -parallel none
+xvfb-run -a mono "$runner" "$root"/tests/*/bin/Debug/net48/*.Tests.dll -parallel none -noshadow

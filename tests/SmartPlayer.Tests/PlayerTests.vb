@@ -1,34 +1,8 @@
-Imports Microsoft.Win32
 Imports SmartPlayer
 
 ''' <summary>The main window and the playlist, as the program joins them, through the stand-in graph.</summary>
 Public Class PlayerTests
-    Implements IDisposable
-
-    Private m_Player As frmSmartPlayer
-
-    Private Shared Function Key() As RegistryKey
-        Return Registry.CurrentUser.CreateSubKey("Software\ZaldeTix\SmartCapture\1.0")
-    End Function
-
-    Private Function Player() As frmSmartPlayer
-        If m_Player Is Nothing Then
-            Ui.Run(Sub()
-                       m_Player = New frmSmartPlayer()
-                       m_Player.Show()
-                   End Sub)
-        End If
-        Return m_Player
-    End Function
-
-    Public Sub Dispose() Implements IDisposable.Dispose
-        If m_Player IsNot Nothing Then Ui.Run(Sub() m_Player.Close())
-    End Sub
-
-    ''' <summary>Calls one of a form's own event handlers, as the form's event would.</summary>
-    Private Shared Sub Handle(ByVal form As Object, ByVal handler As String, ByVal e As EventArgs)
-        form.GetType().GetMethod(handler, Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(form, {form, e})
-    End Sub
+    Inherits WithPlayer
 
     ''' <summary>Puts files in the playlist and plays the first by double-click.</summary>
     Private Sub PlayList(ByVal ParamArray files As String())
@@ -179,6 +153,7 @@ Public Class PlayerTests
     <Fact>
     Public Sub RecordNamesItsFileInAFolderThatExists()
         Key().SetValue("OutputPath", Folder & "/")
+        Key().SetValue("RecFormat", "mp4")
         Ui.Run(Sub() Player().btnRecord_Click(Nothing, EventArgs.Empty))
         Assert.Equal("Yes", Key().GetValue("IsOutputFile"))
         Dim file As String = CStr(Key().GetValue("OutputFile"))

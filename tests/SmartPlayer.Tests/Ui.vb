@@ -50,6 +50,12 @@ Module Ui
         End SyncLock
     End Function
 
+    ''' <summary>Starts action on the UI thread without waiting for it, as for a modal dialog.</summary>
+    Sub Post(ByVal action As Action)
+        If s_Invoker Is Nothing Then Start()
+        s_Invoker.BeginInvoke(action)
+    End Sub
+
     Function Read(Of T)(ByVal value As Func(Of T)) As T
         If s_Invoker Is Nothing Then Start()
         Return CType(s_Invoker.Invoke(value), T)
