@@ -44,7 +44,6 @@ Public Interface IPinInfo
 End Interface
 
 Public Interface IAMCollection
-    ReadOnly Property Count As Integer
     Sub Item(ByVal lItem As Integer, ByRef ppUnk As Object)
 End Interface
 
@@ -448,12 +447,6 @@ Friend Class MediaTypeInfo
     Public ReadOnly Property Subtype As String Implements IMediaTypeInfo.Subtype
         Get
             Return m_Subtype
-        End Get
-    End Property
-
-    Public ReadOnly Property Count As Integer Implements IAMCollection.Count
-        Get
-            Return 1
         End Get
     End Property
 

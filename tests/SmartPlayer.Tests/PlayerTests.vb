@@ -49,6 +49,9 @@ Public Class PlayerTests
                End Sub)
         Assert.True(Ui.WaitFor(Function() Player().lblTime.Text = "00:01 / 00:03"))
         Ui.Run(Sub()
+                   Player().trkSeek.Value = 2
+                   Handle(Player(), "trkSeek_Scroll", EventArgs.Empty)
+                   Assert.Equal(2L, Player().m_FGM.GetCurrentPos())
                    Player().btnStop_Click(Nothing, EventArgs.Empty)
                    Assert.Equal(0L, Player().m_FGM.GetCurrentPos())
                    Assert.Equal("Play", Player().btnPlay.Text)
@@ -76,6 +79,44 @@ Public Class PlayerTests
         Assert.True(Ui.WaitFor(Function() Player().m_frmList.m_iNextFileIndex = 1))
         Assert.True(Ui.WaitFor(Function() Player().m_frmList.m_iNextFileIndex = 0 AndAlso Player().btnPlay.Text = "Pause"))
         Ui.Run(Sub() Assert.Equal({0}, Player().m_frmList.lstFiles.SelectedIndices.Cast(Of Integer)().ToArray()))
+    End Sub
+
+    <Fact>
+    Public Sub DroppedFilesLoadTheFirstAndPlayStartsItsControls()
+        Dim drop As New DataObject(DataFormats.FileDrop, {WriteFile("dropped.qbx", 0, 0, 0, 40, &H71, &H62, &H6F, &H78), WriteWav("dropped.wav", 1)})
+        Ui.Run(Sub()
+                   Dim list As frmList = Player().m_frmList
+                   Handle(list, "lstFiles_DragDrop", New DragEventArgs(drop, 0, 0, 0, DragDropEffects.All, DragDropEffects.All))
+                   Assert.Equal(2, list.lstHide.Items.Count)
+                   Assert.True(Player().btnPlay.Enabled)
+                   Assert.False(list.m_audioVideoControls)
+                   Player().btnPlay_Click(Nothing, EventArgs.Empty)
+                   Assert.True(list.m_audioVideoControls)
+                   Assert.Equal(0, Volume())
+                   Assert.NotNull(Player().m_pVideoWindow)
+                   Assert.EndsWith("dropped.qbx", Player().StatusBar1.Text)
+               End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub DroppedUnreadableFileLeavesPlayDisabled()
+        Dim drop As New DataObject(DataFormats.FileDrop, {WriteFile("unreadable.mp4", Ascii("plain text"))})
+        Ui.Run(Sub()
+                   Handle(Player().m_frmList, "lstFiles_DragDrop", New DragEventArgs(drop, 0, 0, 0, DragDropEffects.All, DragDropEffects.All))
+                   Assert.False(Player().btnPlay.Enabled)
+               End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub ResizedPlayListKeepsItsLayout()
+        Ui.Run(Sub()
+                   Dim list As frmList = Player().m_frmList
+                   list.Size = New Drawing.Size(450, 300)
+                   Assert.Equal(list.Width - 8, list.lstFiles.Width)
+                   Assert.Equal(list.Height - (list.PL_GrpBox1.Height + 24), list.lstFiles.Height)
+                   Assert.Equal(CInt((list.Width - list.PL_GrpBox1.Width) / 2), list.PL_GrpBox1.Left)
+                   Assert.Equal(list.lstFiles.Height, list.PL_GrpBox1.Top)
+               End Sub)
     End Sub
 
     <Fact>
@@ -107,6 +148,9 @@ Public Class PlayerTests
                    Assert.Equal("Unmute", Player().btnMute.Text)
                    Player().btnMute_Click(Nothing, EventArgs.Empty)
                    Assert.Equal(0, Volume())
+                   Player().trkVolume.Value = 5
+                   Handle(Player(), "trkVolume_Scroll", EventArgs.Empty)
+                   Assert.Equal(-1000, Volume())
                    Handle(list, "frmList_KeyDown", New KeyEventArgs(Keys.Enter Or Keys.Alt))
                    Assert.Equal(-1, Player().m_pVideoWindow.FullScreenMode)
                    Handle(list, "frmList_KeyDown", New KeyEventArgs(Keys.Escape))
