@@ -463,6 +463,7 @@ Partial Class frmSetParam
         '
         Me.AutoScaleBaseSize = New System.Drawing.Size(5, 13)
         Me.ClientSize = New System.Drawing.Size(278, 296)
+        Me.Text = "Settings..."
         Me.ControlBox = False
         Me.Controls.Add(Me.btnCancel)
         Me.Controls.Add(Me.btnOK)
@@ -474,7 +475,6 @@ Partial Class frmSetParam
         Me.ShowInTaskbar = False
         Me.SizeGripStyle = System.Windows.Forms.SizeGripStyle.Hide
         Me.StartPosition = System.Windows.Forms.FormStartPosition.CenterParent
-        Me.Text = "Settings..."
         Me.TabControl1.ResumeLayout(False)
         Me.DeviceSettings.ResumeLayout(False)
         Me.GroupBox1.ResumeLayout(False)

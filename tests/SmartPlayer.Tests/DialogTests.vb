@@ -114,6 +114,9 @@ Public Class DialogTests
                    Assert.Equal("15", frm.txtGOP.Text)
                    Assert.Equal(1, frm.CmbOutFileFrmt.SelectedIndex)
                    Assert.NotNull(frm.btnChange.Image)
+                   For Each button As Button In {frm.btnOK, frm.btnCancel, frm.btnResetAll}
+                       Assert.True(frm.ClientRectangle.Contains(button.Bounds), button.Text & " is outside the dialog")
+                   Next
                    frm.btnCancel.PerformClick()
                End Sub)
         Assert.True(Ui.WaitFor(Function() Not Application.OpenForms.OfType(Of frmSetParam)().Any()))
