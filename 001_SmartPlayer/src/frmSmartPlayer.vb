@@ -304,7 +304,10 @@ Partial Public Class frmSmartPlayer
     Private Sub mnuOptions_Click(ByVal sender As Object, ByVal e As EventArgs) Handles mnuOptions.Click
         Dim frm As New frmSetParam
         frm.SetParent(Me)
+        ' The capture timer opens the registry key that the dialog's OK holds open for writing.
+        tmrCapture.Stop()
         frm.ShowDialog(Me)
+        If m_bDeviceOpen Then tmrCapture.Start()
     End Sub
 
     Private Sub mnuSettings_Click(ByVal sender As Object, ByVal e As EventArgs) Handles mnuSettings.Click

@@ -123,6 +123,22 @@ Public Class DialogTests
     End Sub
 
     <Fact>
+    Public Sub OptionsHoldsTheCaptureTimerWhileOpenAndCancelResumesIt()
+        Ui.Run(Sub() Player().btnPreview_Click(Nothing, EventArgs.Empty))
+        Ui.Post(Sub() Player().mnuOptions.PerformClick())
+        Assert.True(Ui.WaitFor(Function() Application.OpenForms.OfType(Of frmSetParam)().Any()))
+        Ui.Run(Sub()
+                   Assert.False(Player().tmrCapture.Enabled)
+                   Application.OpenForms.OfType(Of frmSetParam)().Single().btnCancel.PerformClick()
+               End Sub)
+        Assert.True(Ui.WaitFor(Function() Player().tmrCapture.Enabled))
+        Ui.Run(Sub()
+                   Assert.Equal("Stop", Player().btnPreview.Text)
+                   Player().btnPreview_Click(Nothing, EventArgs.Empty)
+               End Sub)
+    End Sub
+
+    <Fact>
     Public Sub PresetsAndWidthFillTheCombos()
         Dim frm As frmSetParam = OpenOptions()
         Ui.Run(Sub()
