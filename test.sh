@@ -3,7 +3,6 @@
 set -euo pipefail
 cd "$(dirname "$0")"
 root=$(pwd)
-export MONO_IOMAP=all
 dotnet build SmartPlayer.sln -nologo -v q
 packages=$(dotnet nuget locals global-packages --list | sed 's/^global-packages: //')
 runner="$packages/xunit.runner.console/2.9.3/tools/net48/xunit.console.exe"
