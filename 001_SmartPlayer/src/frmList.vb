@@ -124,14 +124,20 @@ Partial Public Class frmList
 
                 Next fileInDir
 
-                ' Only the chosen folder and its direct subfolders are scanned. An exception ends
-                ' the scan, and entries added before it stay in the list.
+                ' Only the chosen folder and its direct subfolders are scanned. A subfolder that
+                ' can't be read is reported and skipped; an exception elsewhere ends the scan, and
+                ' entries added before it stay in the list.
                 dirsInDir = dir.GetDirectories
                 Dim fileInDir2 As IO.FileInfo
                 Dim filesInDir2() As IO.FileInfo
                 Dim dirInDir2 As IO.DirectoryInfo
                 For Each dirInDir2 In dirsInDir
-                    filesInDir2 = dirInDir2.GetFiles
+                    Try
+                        filesInDir2 = dirInDir2.GetFiles
+                    Catch ex As Exception
+                        MsgBox(ex.Message)
+                        Continue For
+                    End Try
                     For Each fileInDir2 In filesInDir2
                         strTempFile2 = Split(fileInDir2.Name, ".") 'contains the extension
 
@@ -150,10 +156,10 @@ Partial Public Class frmList
 
             Try
                 If (Not m_playerForm.btnPlay.Enabled Or m_lastFileRemoved = True) AndAlso m_playerForm.filePlayingInSP = False Then
-                    m_lastFileRemoved = False
                     ' Items(0) throws when the folder gave no playable files; the Try around it
-                    ' swallows that.
+                    ' swallows that, and the emptied list still waits for its first entry.
                     m_playerForm.m_FGM.m_strQBoxFilePath = lstHide.Items(0)
+                    m_lastFileRemoved = False
                     ret = m_playerForm.BuildGraph()
                     m_playerForm.btnPlay.Enabled = True
                     m_playerForm.btnStop.Enabled = False
@@ -177,6 +183,10 @@ Partial Public Class frmList
     Public Sub lstFiles_DoubleClick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles lstFiles.DoubleClick
         If lstFiles.Items.Count > 0 Then
             If m_bCheckFromCleanUp = False Then
+                ' Enter or a double-click with no entry selected plays nothing.
+                If lstFiles.SelectedIndex = -1 Then
+                    Exit Sub
+                End If
                 m_iNextFileIndex = lstFiles.SelectedIndex
             End If
 

@@ -13,6 +13,20 @@ Public Class PlayerTests
                End Sub)
     End Sub
 
+    ''' <summary>Chooses a folder in Add Dir's folder dialog and presses its OK, as the user does.</summary>
+    Private Sub AddDir(ByVal path As String)
+        Dim dialog As Func(Of Form) = Function() Application.OpenForms.Cast(Of Form)().SingleOrDefault(Function(f) f.Text = "Browse For Folder")
+        Dim added As Boolean = False
+        Ui.Run(Sub() Player().m_frmList.FolderBrowserDialog1.SelectedPath = path)
+        Ui.Post(Sub()
+                    Player().m_frmList.btnAdddirec.PerformClick()
+                    added = True
+                End Sub)
+        Assert.True(Ui.WaitFor(Function() dialog() IsNot Nothing))
+        Ui.Run(Sub() dialog().Controls.OfType(Of Button)().Single(Function(b) b.Text = "OK").PerformClick())
+        Assert.True(Ui.WaitFor(Function() added))
+    End Sub
+
     Private Function Volume() As Integer
         Return CType(Player().m_FGM.m_objMediaControl, QuartzTypeLib.IBasicAudio).Volume
     End Function
@@ -120,13 +134,36 @@ Public Class PlayerTests
     End Sub
 
     <Fact>
-    Public Sub RemoveNeedsASelectionAndRemoveAllEmptiesTheList()
+    Public Sub AddDirTakesPlayableFilesOfTheFolderAndItsSubfoldersAndLoadsAnEmptiedList()
+        Dim music As String = IO.Path.Combine(Folder, "music")
+        IO.Directory.CreateDirectory(IO.Path.Combine(music, "live"))
+        Dim files As String() = {WriteWav("music/intro.wav", 1), WriteWav("music/live/song.wav", 1)}
+        WriteFile("music/cover.jpg")
+        Dim drop As New DataObject(DataFormats.FileDrop, {WriteWav("old.wav", 1)})
+        Ui.Run(Sub()
+                   Handle(Player().m_frmList, "lstFiles_DragDrop", New DragEventArgs(drop, 0, 0, 0, DragDropEffects.All, DragDropEffects.All))
+                   Player().m_frmList.btnRemoveAll.PerformClick()
+               End Sub)
+        ' A folder with nothing playable leaves the emptied list waiting for its next first entry.
+        AddDir(IO.Directory.CreateDirectory(IO.Path.Combine(Folder, "empty")).FullName)
+        AddDir(music)
+        Ui.Run(Sub()
+                   Assert.Equal(files, Player().m_frmList.lstHide.Items.Cast(Of String)().ToArray())
+                   Assert.Equal(files(0), Player().m_FGM.m_strQBoxFilePath)
+                   Assert.True(Player().btnPlay.Enabled)
+               End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub EnterAndRemoveNeedASelectionAndRemoveAllEmptiesTheList()
         Dim messages As List(Of String) = Ui.Run(Sub()
                                                      Player().m_frmList.Add({"/a/one.wav", "/a/two.wav"})
                                                      Player().m_frmList.btnRemove.PerformClick()
                                                  End Sub)
         Assert.Equal({"select the file to be deleted"}, messages)
         Ui.Run(Sub()
+                   Handle(Player().m_frmList, "lstFiles_KeyPress", New KeyPressEventArgs(ChrW(13)))
+                   Assert.Null(Player().m_FGM.m_objMediaControl)
                    Assert.Equal(2, Player().m_frmList.lstFiles.Items.Count)
                    Player().m_frmList.lstFiles.SelectedIndex = 1
                    Player().m_frmList.btnRemove.PerformClick()
