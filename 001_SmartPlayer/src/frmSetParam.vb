@@ -248,6 +248,11 @@ Partial Public Class frmSetParam
         Dim TargetStopped As Boolean = False
         Dim TargetStopped1 As Boolean = False
 
+        ' Validated before anything is stopped, so a refused value leaves preview and record running.
+        If Not ValidateInputs() Then
+            Return False
+        End If
+
         ' Preview and record state is read from the parent's button captions. Either one is
         ' stopped through its click handler before the device is closed.
         If (m_frmParent.btnPreview.Text = "Stop") Then
@@ -267,13 +272,9 @@ Partial Public Class frmSetParam
         Dim iError As Integer
         Dim CurrentUser As RegistryKey
 
-        CurrentUser = Registry.CurrentUser.OpenSubKey("Software\ZaldeTix\SmartCapture\1.0", True)
+        CurrentUser = Registry.CurrentUser.CreateSubKey("Software\ZaldeTix\SmartCapture\1.0")
         CurrentUser.SetValue("TypeOfEncoding", hashEncoding(cmbEncodingType.SelectedIndex))
         CurrentUser.Close()
-
-        If Not ValidateInputs() Then
-            Return False
-        End If
 
         '' Externally entered values(txtbox) or external values(combobox) 
         '' are considered for ABitrate & VBitrate
@@ -443,7 +444,7 @@ Partial Public Class frmSetParam
     Private Sub ApplyRecordSettings()
         Dim chkdir As String
         Dim CurrentUser As RegistryKey
-        CurrentUser = Registry.CurrentUser.OpenSubKey("Software\ZaldeTix\SmartCapture\1.0", True)
+        CurrentUser = Registry.CurrentUser.CreateSubKey("Software\ZaldeTix\SmartCapture\1.0")
         chkdir = txtDirectoryPath.Text
         ' An empty path writes nothing, so the previous OutputPath stays. A trailing backslash is
         ' appended, so "D:\Rec" is stored as "D:\Rec\".
@@ -497,6 +498,9 @@ Partial Public Class frmSetParam
                 cmbABitRate.Enabled = True
                 Label2.Enabled = True
                 Label9.Enabled = True
+                ' The custom boxes follow their combos again.
+                cmbABitRate_SelectedIndexChanged(sender, e)
+                cmbVBitRate_SelectedIndexChanged(sender, e)
             Case 1
                 'Audio only
                 GroupBox3.Enabled = False
@@ -505,12 +509,14 @@ Partial Public Class frmSetParam
                 ' from the combo table instead.
                 txtVBitRate.Enabled = False
                 cmbABitRate.Enabled = True
+                cmbABitRate_SelectedIndexChanged(sender, e)
                 Label2.Enabled = True
                 Label9.Enabled = False
             Case 2
                 'Video only
                 GroupBox3.Enabled = True
                 cmbVBitRate.Enabled = True
+                cmbVBitRate_SelectedIndexChanged(sender, e)
                 cmbABitRate.Enabled = False
                 txtABitRate.Enabled = False
                 Label2.Enabled = False

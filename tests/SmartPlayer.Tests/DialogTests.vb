@@ -158,6 +158,8 @@ Public Class DialogTests
 
     <Fact>
     Public Sub CustomBitRatesOutOfRangeAreRefusedBeforeAnythingIsSent()
+        Ui.Run(Sub() Player().btnPreview_Click(Nothing, EventArgs.Empty))
+        Dim graph As Object = Ui.Read(Function() Player().m_FGM.m_objMediaControl)
         Dim frm As frmSetParam = OpenOptions()
         Dim cases As String()() = {
             New String() {"6", "200", "10", "700", "Please enter Bitrates in range 10kbps...128kbps"},
@@ -174,10 +176,21 @@ Public Class DialogTests
                                                      End Sub)
             Assert.Equal({c(4)}, messages)
         Next
+        ' A custom video bit rate keeps its typed value through a switch to audio only and back.
+        Assert.Equal({"Please enter Bitrates in range 32kbps...6000kbps"}, Ui.Run(Sub()
+                                                                                      frm.cmbVBitRate.SelectedIndex = 10
+                                                                                      frm.txtVBitRate.Text = "9000"
+                                                                                      frm.txtGOP.Text = "30"
+                                                                                      frm.cmbEncodingType.SelectedIndex = 1
+                                                                                      frm.cmbEncodingType.SelectedIndex = 0
+                                                                                      frm.btnOK.PerformClick()
+                                                                                  End Sub))
         Ui.Run(Sub()
                    Assert.True(frm.Visible)
                    Assert.Equal(2, Player().param_ABitRate)
                    Assert.Equal("30", Player().param_GOP)
+                   Assert.Same(graph, Player().m_FGM.m_objMediaControl)
+                   Player().btnPreview_Click(Nothing, EventArgs.Empty)
                    frm.Close()
                End Sub)
     End Sub
@@ -194,6 +207,8 @@ Public Class DialogTests
                    frm.txtDirectoryPath.Text = Folder
                    frm.CmbOutFileFrmt.SelectedIndex = 2
                    frm.ChkRenderAll.Checked = True
+                   ' The key may be gone by the time OK is pressed.
+                   Microsoft.Win32.Registry.CurrentUser.DeleteSubKeyTree("Software\ZaldeTix\SmartCapture\1.0")
                    frm.btnOK.PerformClick()
                    Assert.False(frm.Visible)
                    Assert.Equal(1, Player().param_EncodingType)
