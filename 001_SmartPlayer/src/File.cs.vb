@@ -485,15 +485,15 @@ Public Class FilterGraphManager
         End Try
 
         Try
-            CType(m_objMediaControl, Object).Release()
-            CType(m_pMediaEvent, Object).Release()
+            Runtime.InteropServices.Marshal.ReleaseComObject(m_objMediaControl)
+            Runtime.InteropServices.Marshal.ReleaseComObject(m_pMediaEvent)
         Catch ex As Exception
 
         End Try
 
         m_objMediaControl = Nothing
         m_pMediaEvent = Nothing
-        m_pSourceOutPin = Nothing
+        m_pSourceFilter = Nothing
         m_pSourceOutPin = Nothing
 
         m_pDemuxFilter = Nothing

@@ -210,13 +210,13 @@ Module HelperMethods
             strPath = CStr(myKey.GetValue("OutputPath"))
             ' The stored path ends with a backslash, and the last character is cut off before the
             ' directory check.
-            strPath = Microsoft.VisualBasic.Left(strPath, Len(strPath) - 1)
+            If strPath <> "" Then strPath = Microsoft.VisualBasic.Left(strPath, Len(strPath) - 1)
 
             If ((strPath = "") Or (Dir(strPath, FileAttribute.Directory) = "")) Then
                 MsgBox(strPath & " - path not found" & Chr(13) & Chr(10) & _
                         "Please set target directory in Tools -> Options", 64, _
                            "GARVAREXPlayer")
-
+                myKey.Close()
                 Return False
             End If
             recFormat = CStr(myKey.GetValue("RecFormat"))
