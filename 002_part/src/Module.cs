@@ -330,8 +330,7 @@ internal partial class Module
     public unsafe static uint BstrDataAddRef(_bstr_t.Data_t* h)
     {
         _bstr_t.Data_t* value = (_bstr_t.Data_t*)((nint)h + 8);
-        InterlockedIncrement((int*)value);
-        return (uint)(*(int*)value);
+        return (uint)InterlockedIncrement((int*)value);
     }
 
     /// <summary>
@@ -793,10 +792,10 @@ internal partial class Module
         {
             return null;
         }
-        // Walks at most count entries, starting at offset 28 of the parent and following each
-        // entry's offset-28 link. The type field at offset 16 is compared as a raw 32-bit value,
-        // so atomName must use the same byte order the atoms were stored with.
-        tAtom* ptr = (tAtom*)(*(int*)((nint)basePtr + 28));
+        // Walks at most count entries, starting at the parent's first child (offset 32) and
+        // following each entry's offset-28 sibling link. The type field at offset 16 is compared as
+        // a raw 32-bit value, so atomName must use the same byte order the atoms were stored with.
+        tAtom* ptr = (tAtom*)(*(int*)((nint)basePtr + 32));
         while (num <= num2)
         {
             if (*(int*)((nint)ptr + 16) == (int)atomName)
@@ -1075,7 +1074,7 @@ internal partial class Module
         if (num == 0)
         {
             *(sbyte*)((nint)h + 108) = 1;
-            op((CMP4InputPin*)(*(int*)((nint)h + 112)));
+            op((CMP4InputPin*)(*(int*)((nint)h + 124)));
         }
         return 0;
     }
@@ -1584,6 +1583,7 @@ internal partial class Module
         *(int*)((nint)ptr2 + 4) = 0;
         *(int*)((nint)ptr2 + 8) = 0;
         *(int*)((nint)ptr2 + 12) = 0;
+        *(int*)((nint)ptr2 + 20) = 0;
         *(int*)((nint)ptr2 + 24) = 0;
         *(int*)((nint)ptr2 + 32) = 0;
         *(int*)((nint)ptr2 + 28) = 0;
