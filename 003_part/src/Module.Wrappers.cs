@@ -1265,7 +1265,7 @@ internal partial class Module
         }
         if (*(int*)((byte*)self + 120) != 0)
         {
-            return (uint)(*(int*)((byte*)self + 152) * 1024) / *(uint*)((byte*)self + 156) * 10000000L;
+            return (uint)(*(int*)((byte*)self + 152) * 1024) * 10000000L / *(uint*)((byte*)self + 156);
         }
         return 0L;
     }
