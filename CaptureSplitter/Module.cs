@@ -356,7 +356,7 @@ internal partial class Module
 
 	[MethodImpl(MethodImplOptions.PreserveSig | MethodImplOptions.Unmanaged)]
 	[SuppressUnmanagedCodeSecurity]
-	public unsafe static extern CSplitterFilter* ja(CSplitterFilter* filter, IUnknown* outer, int* hr);
+	public unsafe static extern CSplitterFilter* SplitterFilterConstructor(CSplitterFilter* filter, IUnknown* outer, int* hr);
 
 	[MethodImpl(MethodImplOptions.PreserveSig | MethodImplOptions.Unmanaged)]
 	[SuppressUnmanagedCodeSecurity]
@@ -861,7 +861,7 @@ internal partial class Module
 		{
 			if (memory != null)
 			{
-				filter = ja(memory, pUnk, pHR);
+				filter = SplitterFilterConstructor(memory, pUnk, pHR);
 				constructed = true;
 			}
 			else
@@ -972,7 +972,7 @@ internal partial class Module
 		return BaseFilterStop((CBaseFilter*)filter);
 	}
 
-	public static unsafe void H264UtilPointerDestructor(ATL.cw* holder)
+	public static unsafe void H264UtilPointerDestructor(ATL.CH264UtilAutoPtr* holder)
 	{
 		CH264Util* pH264Util = (CH264Util*)(*(int*)holder);
 		if (pH264Util != null)

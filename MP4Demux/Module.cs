@@ -256,37 +256,37 @@ internal partial class Module
     public unsafe extern static int UnmanagedRoutine7(void* p0, uint p1, void* p2);
 
     [MethodImpl(MethodImplOptions.PreserveSig|MethodImplOptions.Unmanaged)]
-    public unsafe extern static void jk(CExpGolomb* p0);
+    public unsafe extern static void ExpGolombLoadNextByte(CExpGolomb* p0);
 
     [MethodImpl(MethodImplOptions.PreserveSig|MethodImplOptions.Unmanaged)]
-    public unsafe extern static int jl(CExpGolomb* p0, int p1);
+    public unsafe extern static int ExpGolombReadBits(CExpGolomb* p0, int p1);
 
     [MethodImpl(MethodImplOptions.PreserveSig|MethodImplOptions.Unmanaged)]
-    public unsafe extern static void lf(CMP4Filter* p0, tAtom* p1, uint p2);
+    public unsafe extern static void FilterScanChildAtoms(CMP4Filter* p0, tAtom* p1, uint p2);
 
     [MethodImpl(MethodImplOptions.PreserveSig|MethodImplOptions.Unmanaged)]
-    public unsafe extern static void og(CMP4InputPin* p0, uint p1, uint p2, byte* p3);
+    public unsafe extern static void InputPinReadBytes(CMP4InputPin* p0, uint p1, uint p2, byte* p3);
 
     [MethodImpl(MethodImplOptions.PreserveSig|MethodImplOptions.Unmanaged)]
-    public unsafe extern static CMP4Filter* mj(CMP4Filter* p0, IUnknown* p1, int* p2);
+    public unsafe extern static CMP4Filter* FilterConstruct(CMP4Filter* p0, IUnknown* p1, int* p2);
 
     [MethodImpl(MethodImplOptions.PreserveSig|MethodImplOptions.Unmanaged)]
-    public unsafe extern static int nc(CMP4Filter* p0, long p1);
+    public unsafe extern static int FilterSeek(CMP4Filter* p0, long p1);
 
     [MethodImpl(MethodImplOptions.PreserveSig|MethodImplOptions.Unmanaged)]
-    public unsafe extern static void mx(CMP4Filter* p0);
+    public unsafe extern static void FilterDeliverEndOfStream(CMP4Filter* p0);
 
     [MethodImpl(MethodImplOptions.PreserveSig|MethodImplOptions.Unmanaged)]
-    public unsafe extern static void mv(CMP4Filter* p0);
+    public unsafe extern static void FilterParseFile(CMP4Filter* p0);
 
     [MethodImpl(MethodImplOptions.PreserveSig|MethodImplOptions.Unmanaged)]
-    public unsafe extern static void op(CMP4InputPin* p0);
+    public unsafe extern static void InputPinStart(CMP4InputPin* p0);
 
     [MethodImpl(MethodImplOptions.PreserveSig|MethodImplOptions.Unmanaged)]
-    public unsafe extern static void os(CMP4InputPin* p0);
+    public unsafe extern static void InputPinExit(CMP4InputPin* p0);
 
     [MethodImpl(MethodImplOptions.PreserveSig|MethodImplOptions.Unmanaged)]
-    public extern static void ka(int p0);
+    public extern static void AtlThrow(int p0);
 
     /// <summary>
     /// Only failing HRESULTs (negative values) throw. S_FALSE and other success codes pass through.
@@ -375,14 +375,14 @@ internal partial class Module
     }
 
     /// <summary>
-    /// The pointer and length are stored first because jk reads from them. The flag is cleared only
-    /// after that first load.
+    /// The pointer and length are stored first because ExpGolombLoadNextByte reads from them. The
+    /// flag is cleared only after that first load.
     /// </summary>
     public unsafe static void ExpGolombSetBuffer(CExpGolomb* h, byte** pInNAL, uint* cInNAL)
     {
         *(int*)((nint)h + 16) = *(int*)pInNAL;
         *(int*)((nint)h + 20) = *(int*)cInNAL;
-        jk(h);
+        ExpGolombLoadNextByte(h);
         *(int*)((nint)h + 8) = 0;
     }
 
@@ -392,7 +392,7 @@ internal partial class Module
         // Count leading zero bits into the byte at offset 13, refilling whenever the bit counter
         // at offset 4 reaches zero. Reading stops with 0 only when a refill is needed and the
         // consumed count at offset 24 has passed the length at offset 20.
-        if (jl(h, 1) == 0)
+        if (ExpGolombReadBits(h, 1) == 0)
         {
             CExpGolomb* ptr = (CExpGolomb*)((nint)h + 4);
             do
@@ -407,13 +407,13 @@ internal partial class Module
                     {
                         return 0;
                     }
-                    jk(h);
+                    ExpGolombLoadNextByte(h);
                 }
                 *(sbyte*)((nint)h + 13) = (sbyte)(*(byte*)((nint)h + 13) + 1);
             }
-            while (jl(h, 1) == 0);
+            while (ExpGolombReadBits(h, 1) == 0);
         }
-        *(int*)value = (1 << *(byte*)((nint)h + 13)) + jl(h, *(byte*)((nint)h + 13)) - 1;
+        *(int*)value = (1 << *(byte*)((nint)h + 13)) + ExpGolombReadBits(h, *(byte*)((nint)h + 13)) - 1;
         return 1;
     }
 
@@ -423,7 +423,7 @@ internal partial class Module
         // first bits would come from an exhausted word.
         if (*(int*)((nint)h + 8) != 0)
         {
-            jk(h);
+            ExpGolombLoadNextByte(h);
         }
         return ExpGolombReadCode(h, val);
     }
@@ -432,7 +432,7 @@ internal partial class Module
     {
         if (*(int*)((nint)h + 8) != 0)
         {
-            jk(h);
+            ExpGolombLoadNextByte(h);
         }
         // The signed mapping is odd k to (k+1)/2 and even k to -k/2. So codes 1, 2, 3 and 4 give
         // 1, -1, 2 and -2, and code 0 stays 0.
@@ -591,7 +591,7 @@ internal partial class Module
 
     /// <summary>
     /// A null source stays null. A non-null source that cannot be duplicated raises E_OUTOFMEMORY
-    /// through ka, so the copy is never silently empty.
+    /// through AtlThrow, so the copy is never silently empty.
     /// </summary>
     [SpecialName]
     public unsafe static ATL.CComBSTR* ComBstrCopyConstruct(ATL.CComBSTR* h, ATL.CComBSTR* src)
@@ -609,7 +609,7 @@ internal partial class Module
         *(int*)h = value;
         if (*(int*)src != 0 && value == 0)
         {
-            ka(-2147024882);
+            AtlThrow(-2147024882);
         }
         return h;
     }
@@ -777,15 +777,15 @@ internal partial class Module
     }
 
     /// <summary>
-    /// The child count at offset 24 is filled lazily by lf on first use. An atom whose count is
-    /// still 0 after that call has no children, and the result is null.
+    /// The child count at offset 24 is filled lazily by FilterScanChildAtoms on first use. An atom
+    /// whose count is still 0 after that call has no children, and the result is null.
     /// </summary>
     public unsafe static tAtom* FindChildAtom(CMP4Filter* h, tAtom* basePtr, uint atomName)
     {
         uint num = 1u;
         if (*(int*)((nint)basePtr + 24) == 0)
         {
-            lf(h, basePtr, 0u);
+            FilterScanChildAtoms(h, basePtr, 0u);
         }
         uint num2 = (uint)(*(int*)((nint)basePtr + 24));
         if (num2 == 0)
@@ -816,7 +816,7 @@ internal partial class Module
     {
         if (*(int*)((nint)@base + 24) == 0)
         {
-            lf(h, @base, 0u);
+            FilterScanChildAtoms(h, @base, 0u);
         }
         return (uint)(*(int*)((nint)@base + 24));
     }
@@ -831,12 +831,12 @@ internal partial class Module
         {
             return 0;
         }
-        og((CMP4InputPin*)(*(int*)((nint)h + 124)), offset, numBytes, buf);
+        InputPinReadBytes((CMP4InputPin*)(*(int*)((nint)h + 124)), offset, numBytes, buf);
         return 1;
     }
 
     [SpecialName]
-    public unsafe static ATL.ap* SimpleArrayConstruct(ATL.ap* h)
+    public unsafe static ATL.CAtomArray* SimpleArrayConstruct(ATL.CAtomArray* h)
     {
         *(int*)h = 0;
         *(int*)((nint)h + 4) = 0;
@@ -847,7 +847,7 @@ internal partial class Module
     /// <summary>
     /// Freeing also resets size and capacity, so the array stays usable and empty afterwards.
     /// </summary>
-    public unsafe static void SimpleArrayDestruct(ATL.ap* h)
+    public unsafe static void SimpleArrayDestruct(ATL.CAtomArray* h)
     {
         uint num = (uint)(*(int*)h);
         if (num != 0)
@@ -859,12 +859,12 @@ internal partial class Module
         *(int*)((nint)h + 8) = 0;
     }
 
-    public unsafe static int SimpleArrayGetSize(ATL.ap* h)
+    public unsafe static int SimpleArrayGetSize(ATL.CAtomArray* h)
     {
         return *(int*)((nint)h + 4);
     }
 
-    public unsafe static void SimpleArrayRemoveAll(ATL.ap* h)
+    public unsafe static void SimpleArrayRemoveAll(ATL.CAtomArray* h)
     {
         uint num = (uint)(*(int*)h);
         if (num != 0)
@@ -880,7 +880,7 @@ internal partial class Module
     /// Elements are two bytes wide. An index outside 0 to size-1 raises
     /// EXCEPTION_ARRAY_BOUNDS_EXCEEDED instead of returning memory.
     /// </summary>
-    public unsafe static ushort* SimpleArrayGetAt(ATL.ap* h, int nIndex)
+    public unsafe static ushort* SimpleArrayGetAt(ATL.CAtomArray* h, int nIndex)
     {
         if (nIndex >= 0 && nIndex < *(int*)((nint)h + 4))
         {
@@ -977,7 +977,7 @@ internal partial class Module
         {
             if (ptr != null)
             {
-                ptr2 = mj(ptr, pUnk, pHR);
+                ptr2 = FilterConstruct(ptr, pUnk, pHR);
                 flag = true;
             }
             else
@@ -1060,8 +1060,8 @@ internal partial class Module
     }
 
     /// <summary>
-    /// The state is read before BaseFilterPause changes it. The start step at offset 108 and op
-    /// therefore run only when pausing from state 0, and not on pause after run.
+    /// The state is read before BaseFilterPause changes it. The start step at offset 108 and
+    /// InputPinStart therefore run only when pausing from state 0, and not on pause after run.
     /// </summary>
     public unsafe static int FilterPause(CMP4Filter* h)
     {
@@ -1074,7 +1074,7 @@ internal partial class Module
         if (num == 0)
         {
             *(sbyte*)((nint)h + 108) = 1;
-            op((CMP4InputPin*)(*(int*)((nint)h + 124)));
+            InputPinStart((CMP4InputPin*)(*(int*)((nint)h + 124)));
         }
         return 0;
     }
@@ -1095,8 +1095,8 @@ internal partial class Module
 
     public unsafe static void FilterRestart(CMP4Filter* h)
     {
-        os((CMP4InputPin*)(*(int*)((nint)h + 124)));
-        mx(h);
+        InputPinExit((CMP4InputPin*)(*(int*)((nint)h + 124)));
+        FilterDeliverEndOfStream(h);
     }
 
     public unsafe static int FilterGetVideoSize(CMP4Filter* h, uint* ulWidth, uint* ulHeight)
@@ -1118,7 +1118,7 @@ internal partial class Module
     }
 
     [SpecialName]
-    public unsafe static ATL.bk* H264UtilPtrConstruct(ATL.bk* h)
+    public unsafe static ATL.CH264UtilAutoPtr* H264UtilPtrConstruct(ATL.CH264UtilAutoPtr* h)
     {
         *(int*)h = 0;
         return h;
@@ -1127,7 +1127,7 @@ internal partial class Module
     /// <summary>
     /// The pointer is cleared after freeing, so a second call or destruction does nothing.
     /// </summary>
-    public unsafe static void H264UtilPtrDestruct(ATL.bk* h)
+    public unsafe static void H264UtilPtrDestruct(ATL.CH264UtilAutoPtr* h)
     {
         CH264Util* ptr = (CH264Util*)(*(int*)h);
         if (ptr != null)
@@ -1138,12 +1138,12 @@ internal partial class Module
         *(int*)h = 0;
     }
 
-    public unsafe static void H264UtilPtrAttach(ATL.bk* h, CH264Util* p)
+    public unsafe static void H264UtilPtrAttach(ATL.CH264UtilAutoPtr* h, CH264Util* p)
     {
         *(int*)h = (int)p;
     }
 
-    public unsafe static void H264UtilPtrFree(ATL.bk* h)
+    public unsafe static void H264UtilPtrFree(ATL.CH264UtilAutoPtr* h)
     {
         CH264Util* ptr = (CH264Util*)(*(int*)h);
         if (ptr != null)
@@ -1258,13 +1258,13 @@ internal partial class Module
                 case 0u:
                     ThreadReply((CAMThread*)h, 0u);
                     continue;
-                // The reply is sent before the work so the requesting thread is released while mv
-                // and mx run. Offset -176 reaches the owning filter from this embedded thread
-                // object.
+                // The reply is sent before the work so the requesting thread is released while
+                // FilterParseFile and FilterDeliverEndOfStream run. Offset -176 reaches the owning
+                // filter from this embedded thread object.
                 case 1u:
                     ThreadReply((CAMThread*)h, 0u);
-                    mv((CMP4Filter*)(*(int*)((nint)h - 176)));
-                    mx((CMP4Filter*)(*(int*)((nint)h - 176)));
+                    FilterParseFile((CMP4Filter*)(*(int*)((nint)h - 176)));
+                    FilterDeliverEndOfStream((CMP4Filter*)(*(int*)((nint)h - 176)));
                     continue;
                 // Request 2 leaves the loop, and the final reply is sent only after the loop ends,
                 // just before the thread returns.
@@ -1304,35 +1304,35 @@ internal partial class Module
     }
 
     [SpecialName]
-    public unsafe static ATL.bq* PointerHolderConstruct(ATL.bq* h)
+    public unsafe static ATL.CComPtrBase_IAsyncReader* PointerHolderConstruct(ATL.CComPtrBase_IAsyncReader* h)
     {
         *(int*)h = 0;
         return h;
     }
 
-    public unsafe static IAsyncReader* ReaderPtrGet(ATL.br* h)
+    public unsafe static IAsyncReader* ReaderPtrGet(ATL.CComPtr_IAsyncReader* h)
     {
         return (IAsyncReader*)(*(int*)h);
     }
 
-    public unsafe static IAsyncReader** ReaderPtrAddress(ATL.br* h)
+    public unsafe static IAsyncReader** ReaderPtrAddress(ATL.CComPtr_IAsyncReader* h)
     {
         return (IAsyncReader**)h;
     }
 
-    public unsafe static ATL.bs* ReaderPtrMember(ATL.br* h)
+    public unsafe static ATL.NoAddRefRelease_IAsyncReader* ReaderPtrMember(ATL.CComPtr_IAsyncReader* h)
     {
-        return (ATL.bs*)(*(int*)h);
+        return (ATL.NoAddRefRelease_IAsyncReader*)(*(int*)h);
     }
 
     [return: MarshalAs(UnmanagedType.U1)]
-    public unsafe static bool ReaderPtrIsNull(ATL.br* h)
+    public unsafe static bool ReaderPtrIsNull(ATL.CComPtr_IAsyncReader* h)
     {
         return *(int*)h == 0;
     }
 
     [SpecialName]
-    public unsafe static ATL.br* ReaderPtrConstruct(ATL.br* h)
+    public unsafe static ATL.CComPtr_IAsyncReader* ReaderPtrConstruct(ATL.CComPtr_IAsyncReader* h)
     {
         *(int*)h = 0;
         return h;
@@ -1481,7 +1481,7 @@ internal partial class Module
         }
         // Offset -120 reaches the owning filter from this seeking interface, which lives inside
         // the pin.
-        return nc((CMP4Filter*)(*(int*)((nint)h - 120)), num);
+        return FilterSeek((CMP4Filter*)(*(int*)((nint)h - 120)), num);
     }
 
     public unsafe static int OutputPinGetPositions(CMP4OutputPin* h, long* pCurrent, long* pStop)
@@ -1536,13 +1536,13 @@ internal partial class Module
     }
 
     [SpecialName]
-    public unsafe static bv* SamplePtrConstruct(bv* h)
+    public unsafe static IMediaSamplePtr* SamplePtrConstruct(IMediaSamplePtr* h)
     {
         *(int*)h = 0;
         return h;
     }
 
-    public unsafe static IMediaSample* SamplePtrGet(bv* h)
+    public unsafe static IMediaSample* SamplePtrGet(IMediaSamplePtr* h)
     {
         return (IMediaSample*)(*(int*)h);
     }
@@ -1550,7 +1550,7 @@ internal partial class Module
     /// <summary>
     /// Dereferencing an empty holder raises E_POINTER instead of returning null.
     /// </summary>
-    public unsafe static IMediaSample* SamplePtrMember(bv* h)
+    public unsafe static IMediaSample* SamplePtrMember(IMediaSamplePtr* h)
     {
         if (*(int*)h == 0)
         {

@@ -42,7 +42,6 @@ internal struct CMediaType { }
 internal struct CAMThread { }
 internal struct CCritSec { }
 internal struct CAutoLock { }
-internal struct bv { }
 
 namespace ATL
 {
@@ -59,12 +58,6 @@ namespace ATL
     internal struct CRegKey { }
     internal struct NoAddRefRelease_IAsyncReader { }
     internal struct _ATL_WIN_MODULE70 { }
-    internal struct ap { }
-    internal struct bk { }
-    internal struct bq { }
-    internal struct br { }
-    internal struct bs { }
-    internal struct cw { }
 }
 
 namespace std
