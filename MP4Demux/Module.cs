@@ -306,21 +306,21 @@ internal partial class Module
     [SpecialName]
     public unsafe static _bstr_t* BstrCopyConstruct(_bstr_t* h, _bstr_t* s)
     {
-        int num = *(int*)s;
-        *(int*)h = num;
-        if (num != 0)
+        int data = *(int*)s;
+        *(int*)h = data;
+        if (data != 0)
         {
-            InterlockedIncrement((int*)(num + 8u));
+            InterlockedIncrement((int*)(data + 8u));
         }
         return h;
     }
 
     public unsafe static void BstrAddRef(_bstr_t* h)
     {
-        uint num = (uint)(*(int*)h);
-        if (num != 0)
+        uint data = (uint)(*(int*)h);
+        if (data != 0)
         {
-            InterlockedIncrement((int*)(num + 8u));
+            InterlockedIncrement((int*)(data + 8u));
         }
     }
 
@@ -329,8 +329,7 @@ internal partial class Module
     /// </summary>
     public unsafe static uint BstrDataAddRef(_bstr_t.Data_t* h)
     {
-        _bstr_t.Data_t* value = (_bstr_t.Data_t*)((nint)h + 8);
-        return (uint)InterlockedIncrement((int*)value);
+        return (uint)InterlockedIncrement((int*)((nint)h + 8));
     }
 
     /// <summary>
@@ -340,10 +339,10 @@ internal partial class Module
     public unsafe static _variant_t* VariantCopyConstruct(_variant_t* h, _variant_t* varSrc)
     {
         VariantInit((tagVARIANT*)h);
-        int num = VariantCopy((tagVARIANT*)h, (tagVARIANT*)varSrc);
-        if (num < 0)
+        int hr = VariantCopy((tagVARIANT*)h, (tagVARIANT*)varSrc);
+        if (hr < 0)
         {
-            _com_issue_error(num);
+            _com_issue_error(hr);
         }
         return h;
     }
@@ -394,13 +393,12 @@ internal partial class Module
         // consumed count at offset 24 has passed the length at offset 20.
         if (ExpGolombReadBits(h, 1) == 0)
         {
-            CExpGolomb* ptr = (CExpGolomb*)((nint)h + 4);
             do
             {
                 // Running out of bits partway through a prefix sets the refill flag before the
                 // next buffer load. A caller can then see through ExpGolombGetRefillFlag that the
                 // input was crossed.
-                if (*(sbyte*)ptr == 0)
+                if (*(sbyte*)((nint)h + 4) == 0)
                 {
                     *(int*)((nint)h + 8) = 1;
                     if ((uint)(*(int*)((nint)h + 24)) > (uint)(*(int*)((nint)h + 20)))
@@ -436,22 +434,20 @@ internal partial class Module
         }
         // The signed mapping is odd k to (k+1)/2 and even k to -k/2. So codes 1, 2, 3 and 4 give
         // 1, -1, 2 and -2, and code 0 stays 0.
-        bool num = ExpGolombReadCode(h, (uint*)val) != 0;
-        if (num)
+        bool read = ExpGolombReadCode(h, (uint*)val) != 0;
+        if (read)
         {
-            int num2 = *val;
-            if (num2 % 2 != 0)
+            int code = *val;
+            if (code % 2 != 0)
             {
-                int num3 = num2 + 1;
-                *val = num3;
-                *val = num3 / 2;
+                *val = (code + 1) / 2;
             }
             else
             {
-                *val = num2 / -2;
+                *val = code / -2;
             }
         }
-        return num ? 1 : 0;
+        return read ? 1 : 0;
     }
 
     public unsafe static int ExpGolombGetRefillFlag(CExpGolomb* h)
@@ -472,30 +468,30 @@ internal partial class Module
         *(int*)((nint)h + 28) = 0;
         // If the constructor throws, the finally block deletes the raw allocation. A failed
         // allocation leaves the decoder pointer null without throwing.
-        CExpGolomb* ptr = (CExpGolomb*)@new(32u);
-        bool flag = false;
-        CExpGolomb* ptr2;
+        CExpGolomb* memory = (CExpGolomb*)@new(32u);
+        bool constructed = false;
+        CExpGolomb* decoder;
         try
         {
-            if (ptr != null)
+            if (memory != null)
             {
-                ptr2 = ExpGolombConstruct(ptr);
-                flag = true;
+                decoder = ExpGolombConstruct(memory);
+                constructed = true;
             }
             else
             {
-                ptr2 = null;
-                flag = true;
+                decoder = null;
+                constructed = true;
             }
         }
         finally
         {
-            if (!flag)
+            if (!constructed)
             {
-                delete(ptr);
+                delete(memory);
             }
         }
-        *(int*)h = (int)ptr2;
+        *(int*)h = (int)decoder;
         return h;
     }
 
@@ -505,11 +501,11 @@ internal partial class Module
     /// </summary>
     public unsafe static void H264UtilDestruct(CH264Util* h)
     {
-        CExpGolomb* ptr = (CExpGolomb*)(*(int*)h);
-        if (ptr != null)
+        CExpGolomb* decoder = (CExpGolomb*)(*(int*)h);
+        if (decoder != null)
         {
-            ExpGolombDestruct(ptr);
-            delete(ptr);
+            ExpGolombDestruct(decoder);
+            delete(decoder);
         }
     }
 
@@ -568,7 +564,7 @@ internal partial class Module
         {
             InitializeCriticalSection((_RTL_CRITICAL_SECTION*)h);
         }
-        catch when (true)
+        catch
         {
             // InitializeCriticalSection can raise on low memory. STATUS_NO_MEMORY maps to
             // E_OUTOFMEMORY and any other exception to E_FAIL, so the caller gets an HRESULT
@@ -596,18 +592,18 @@ internal partial class Module
     [SpecialName]
     public unsafe static ATL.CComBSTR* ComBstrCopyConstruct(ATL.CComBSTR* h, ATL.CComBSTR* src)
     {
-        uint num = (uint)(*(int*)src);
-        int value;
-        if (num == 0)
+        uint source = (uint)(*(int*)src);
+        int copy;
+        if (source == 0)
         {
-            value = 0;
+            copy = 0;
         }
         else
         {
-            value = (int)SysAllocStringByteLen((sbyte*)(*(int*)src), SysStringByteLen((ushort*)num));
+            copy = (int)SysAllocStringByteLen((sbyte*)(*(int*)src), SysStringByteLen((ushort*)source));
         }
-        *(int*)h = value;
-        if (*(int*)src != 0 && value == 0)
+        *(int*)h = copy;
+        if (*(int*)src != 0 && copy == 0)
         {
             AtlThrow(-2147024882);
         }
@@ -616,12 +612,12 @@ internal partial class Module
 
     public unsafe static ushort* ComBstrCopy(ATL.CComBSTR* h)
     {
-        uint num = (uint)(*(int*)h);
-        if (num == 0)
+        uint source = (uint)(*(int*)h);
+        if (source == 0)
         {
             return null;
         }
-        return (ushort*)SysAllocStringByteLen((sbyte*)(*(int*)h), SysStringByteLen((ushort*)num));
+        return (ushort*)SysAllocStringByteLen((sbyte*)(*(int*)h), SysStringByteLen((ushort*)source));
     }
 
     [return: MarshalAs(UnmanagedType.U1)]
@@ -639,11 +635,11 @@ internal partial class Module
     public unsafe static ATL.CComVariant* ComVariantCopyConstruct(ATL.CComVariant* h, ATL.CComVariant* varSrc)
     {
         *(short*)h = 0;
-        int num = VariantCopy((tagVARIANT*)h, (tagVARIANT*)varSrc);
-        if (num < 0)
+        int hr = VariantCopy((tagVARIANT*)h, (tagVARIANT*)varSrc);
+        if (hr < 0)
         {
             *(short*)h = 10;
-            *(int*)((nint)h + 8) = num;
+            *(int*)((nint)h + 8) = hr;
         }
         return h;
     }
@@ -659,11 +655,11 @@ internal partial class Module
     /// </summary>
     public unsafe static void ComVariantInternalCopy(ATL.CComVariant* h, tagVARIANT* pSrc)
     {
-        int num = VariantCopy((tagVARIANT*)h, pSrc);
-        if (num < 0)
+        int hr = VariantCopy((tagVARIANT*)h, pSrc);
+        if (hr < 0)
         {
             *(short*)h = 10;
-            *(int*)((nint)h + 8) = num;
+            *(int*)((nint)h + 8) = hr;
         }
     }
 
@@ -675,9 +671,9 @@ internal partial class Module
     public unsafe static ATL.CHandle* HandleCopyConstruct(ATL.CHandle* n, ATL.CHandle* h)
     {
         *(int*)n = 0;
-        void* value = (void*)(*(int*)h);
+        void* handle = (void*)(*(int*)h);
         *(int*)h = 0;
-        *(int*)n = (int)value;
+        *(int*)n = (int)handle;
         return n;
     }
 
@@ -688,9 +684,9 @@ internal partial class Module
 
     public unsafe static void* HandleDetach(ATL.CHandle* h)
     {
-        int num = *(int*)h;
+        int handle = *(int*)h;
         *(int*)h = 0;
-        return (void*)num;
+        return (void*)handle;
     }
 
     /// <summary>
@@ -699,15 +695,15 @@ internal partial class Module
     /// </summary>
     public unsafe static void WinModuleClearAtoms(ATL._ATL_WIN_MODULE70* h)
     {
-        ATL._ATL_WIN_MODULE70* ptr = (ATL._ATL_WIN_MODULE70*)((nint)h + 32);
-        uint num = (uint)(*(int*)ptr);
-        if (num != 0)
+        ATL._ATL_WIN_MODULE70* atoms = (ATL._ATL_WIN_MODULE70*)((nint)h + 32);
+        uint data = (uint)(*(int*)atoms);
+        if (data != 0)
         {
-            free((void*)num);
-            *(int*)ptr = 0;
+            free((void*)data);
+            *(int*)atoms = 0;
         }
-        *(int*)((nint)ptr + 4) = 0;
-        *(int*)((nint)ptr + 8) = 0;
+        *(int*)((nint)atoms + 4) = 0;
+        *(int*)((nint)atoms + 8) = 0;
     }
 
     /// <summary>
@@ -717,17 +713,17 @@ internal partial class Module
     public unsafe static ATL.CRegKey* RegKeyCopyConstruct(ATL.CRegKey* h, ATL.CRegKey* key)
     {
         *(int*)h = 0;
-        HKEY__* value = (HKEY__*)(*(int*)key);
+        HKEY__* hKey = (HKEY__*)(*(int*)key);
         *(int*)key = 0;
-        *(int*)h = (int)value;
+        *(int*)h = (int)hKey;
         return h;
     }
 
     public unsafe static HKEY__* RegKeyDetach(ATL.CRegKey* h)
     {
-        int num = *(int*)h;
+        int hKey = *(int*)h;
         *(int*)h = 0;
-        return (HKEY__*)num;
+        return (HKEY__*)hKey;
     }
 
     public unsafe static void RegKeyAttach(ATL.CRegKey* h, HKEY__* hKey)
@@ -770,10 +766,10 @@ internal partial class Module
     /// </summary>
     public unsafe static ulong swapI64(byte* pByte)
     {
-        int num = pByte != null ? ((((*pByte << 8) | *(byte*)((nint)pByte + 1)) << 8 | *(byte*)((nint)pByte + 2)) << 8 | *(byte*)((nint)pByte + 3)) : 0;
-        byte* value = (byte*)((nint)pByte + 4);
-        uint num2 = ((value == null) ? 0u : ((((uint)(*value) << 8) | *(byte*)((nint)value + 1)) << 8 | *(byte*)((nint)value + 2)) << 8 | *(byte*)((nint)value + 3));
-        return (ulong)(uint)num << 32 | num2;
+        int high = pByte != null ? ((((*pByte << 8) | *(byte*)((nint)pByte + 1)) << 8 | *(byte*)((nint)pByte + 2)) << 8 | *(byte*)((nint)pByte + 3)) : 0;
+        byte* lowBytes = (byte*)((nint)pByte + 4);
+        uint low = ((lowBytes == null) ? 0u : ((((uint)(*lowBytes) << 8) | *(byte*)((nint)lowBytes + 1)) << 8 | *(byte*)((nint)lowBytes + 2)) << 8 | *(byte*)((nint)lowBytes + 3));
+        return (ulong)(uint)high << 32 | low;
     }
 
     /// <summary>
@@ -782,28 +778,28 @@ internal partial class Module
     /// </summary>
     public unsafe static tAtom* FindChildAtom(CMP4Filter* h, tAtom* basePtr, uint atomName)
     {
-        uint num = 1u;
+        uint index = 1u;
         if (*(int*)((nint)basePtr + 24) == 0)
         {
             FilterScanChildAtoms(h, basePtr, 0u);
         }
-        uint num2 = (uint)(*(int*)((nint)basePtr + 24));
-        if (num2 == 0)
+        uint count = (uint)(*(int*)((nint)basePtr + 24));
+        if (count == 0)
         {
             return null;
         }
         // Walks at most count entries, starting at the parent's first child (offset 32) and
         // following each entry's offset-28 sibling link. The type field at offset 16 is compared as
         // a raw 32-bit value, so atomName must use the same byte order the atoms were stored with.
-        tAtom* ptr = (tAtom*)(*(int*)((nint)basePtr + 32));
-        while (num <= num2)
+        tAtom* child = (tAtom*)(*(int*)((nint)basePtr + 32));
+        while (index <= count)
         {
-            if (*(int*)((nint)ptr + 16) == (int)atomName)
+            if (*(int*)((nint)child + 16) == (int)atomName)
             {
-                return ptr;
+                return child;
             }
-            num = unchecked(num + 1);
-            ptr = (tAtom*)(*(int*)((nint)ptr + 28));
+            index++;
+            child = (tAtom*)(*(int*)((nint)child + 28));
         }
         return null;
     }
@@ -849,10 +845,10 @@ internal partial class Module
     /// </summary>
     public unsafe static void SimpleArrayDestruct(ATL.CAtomArray* h)
     {
-        uint num = (uint)(*(int*)h);
-        if (num != 0)
+        uint data = (uint)(*(int*)h);
+        if (data != 0)
         {
-            free((void*)num);
+            free((void*)data);
             *(int*)h = 0;
         }
         *(int*)((nint)h + 4) = 0;
@@ -866,10 +862,10 @@ internal partial class Module
 
     public unsafe static void SimpleArrayRemoveAll(ATL.CAtomArray* h)
     {
-        uint num = (uint)(*(int*)h);
-        if (num != 0)
+        uint data = (uint)(*(int*)h);
+        if (data != 0)
         {
-            free((void*)num);
+            free((void*)data);
             *(int*)h = 0;
         }
         *(int*)((nint)h + 4) = 0;
@@ -970,30 +966,30 @@ internal partial class Module
     /// </summary>
     public unsafe static CUnknown* CreateFilterInstance(IUnknown* pUnk, int* pHR)
     {
-        CMP4Filter* ptr = (CMP4Filter*)@new(224u);
-        bool flag = false;
-        CMP4Filter* ptr2;
+        CMP4Filter* memory = (CMP4Filter*)@new(224u);
+        bool constructed = false;
+        CMP4Filter* filter;
         try
         {
-            if (ptr != null)
+            if (memory != null)
             {
-                ptr2 = FilterConstruct(ptr, pUnk, pHR);
-                flag = true;
+                filter = FilterConstruct(memory, pUnk, pHR);
+                constructed = true;
             }
             else
             {
-                ptr2 = null;
-                flag = true;
+                filter = null;
+                constructed = true;
             }
         }
         finally
         {
-            if (!flag)
+            if (!constructed)
             {
-                delete(ptr);
+                delete(memory);
             }
         }
-        return (CUnknown*)ptr2;
+        return (CUnknown*)filter;
     }
 
     /// <summary>
@@ -1002,16 +998,16 @@ internal partial class Module
     /// </summary>
     public unsafe static int FilterGetPinCount(CMP4Filter* h)
     {
-        uint num = (uint)(*(int*)((nint)h + 128));
-        if (num != 0 && *(int*)((nint)h + 132) != 0)
+        uint firstOutput = (uint)(*(int*)((nint)h + 128));
+        if (firstOutput != 0 && *(int*)((nint)h + 132) != 0)
         {
             return 3;
         }
-        if (num != 0 && *(int*)((nint)h + 132) == 0)
+        if (firstOutput != 0 && *(int*)((nint)h + 132) == 0)
         {
             return 2;
         }
-        if (num == 0 && *(int*)((nint)h + 132) != 0)
+        if (firstOutput == 0 && *(int*)((nint)h + 132) != 0)
         {
             return 2;
         }
@@ -1030,10 +1026,10 @@ internal partial class Module
         }
         if (n == 1)
         {
-            uint num = (uint)(*(int*)((nint)h + 128));
-            if (num != 0)
+            uint firstOutput = (uint)(*(int*)((nint)h + 128));
+            if (firstOutput != 0)
             {
-                return (CBasePin*)num;
+                return (CBasePin*)firstOutput;
             }
             return (CBasePin*)(*(int*)((nint)h + 132));
         }
@@ -1065,13 +1061,13 @@ internal partial class Module
     /// </summary>
     public unsafe static int FilterPause(CMP4Filter* h)
     {
-        int num = *(int*)((nint)h + 8);
-        int num2 = BaseFilterPause((CBaseFilter*)h);
-        if (num2 < 0)
+        int state = *(int*)((nint)h + 8);
+        int hr = BaseFilterPause((CBaseFilter*)h);
+        if (hr < 0)
         {
-            return num2;
+            return hr;
         }
-        if (num == 0)
+        if (state == 0)
         {
             *(sbyte*)((nint)h + 108) = 1;
             InputPinStart((CMP4InputPin*)(*(int*)((nint)h + 124)));
@@ -1129,11 +1125,11 @@ internal partial class Module
     /// </summary>
     public unsafe static void H264UtilPtrDestruct(ATL.CH264UtilAutoPtr* h)
     {
-        CH264Util* ptr = (CH264Util*)(*(int*)h);
-        if (ptr != null)
+        CH264Util* util = (CH264Util*)(*(int*)h);
+        if (util != null)
         {
-            H264UtilDestruct(ptr);
-            delete(ptr);
+            H264UtilDestruct(util);
+            delete(util);
         }
         *(int*)h = 0;
     }
@@ -1145,11 +1141,11 @@ internal partial class Module
 
     public unsafe static void H264UtilPtrFree(ATL.CH264UtilAutoPtr* h)
     {
-        CH264Util* ptr = (CH264Util*)(*(int*)h);
-        if (ptr != null)
+        CH264Util* util = (CH264Util*)(*(int*)h);
+        if (util != null)
         {
-            H264UtilDestruct(ptr);
-            delete(ptr);
+            H264UtilDestruct(util);
+            delete(util);
         }
         *(int*)h = 0;
     }
@@ -1183,11 +1179,11 @@ internal partial class Module
     {
         // The handle is swapped to 0 atomically, so only one caller waits on and closes it.
         // Waiting is unbounded, so the worker must be able to exit.
-        void* ptr = (void*)InterlockedExchange((int*)((nint)h + 20), 0);
-        if (ptr != null)
+        void* handle = (void*)InterlockedExchange((int*)((nint)h + 20), 0);
+        if (handle != null)
         {
-            WaitForSingleObject(ptr, uint.MaxValue);
-            CloseHandle(ptr);
+            WaitForSingleObject(handle, uint.MaxValue);
+            CloseHandle(handle);
         }
     }
 
@@ -1249,8 +1245,8 @@ internal partial class Module
         *(int*)((nint)h + 112) = (int)GetCurrentThreadId();
         while (true)
         {
-            uint num = ThreadGetRequest((CAMThread*)h);
-            switch (num)
+            uint request = ThreadGetRequest((CAMThread*)h);
+            switch (request)
             {
                 default:
                     continue;
@@ -1397,11 +1393,11 @@ internal partial class Module
     public unsafe static int OutputPinBreakConnect(CMP4OutputPin* h)
     {
         int result = BaseOutputPinBreakConnect((CBaseOutputPin*)h);
-        COutputQueue* ptr = (COutputQueue*)(*(int*)((nint)h + 236));
-        if (ptr != null)
+        COutputQueue* queue = (COutputQueue*)(*(int*)((nint)h + 236));
+        if (queue != null)
         {
-            OutputQueueDestruct(ptr);
-            delete(ptr);
+            OutputQueueDestruct(queue);
+            delete(queue);
             *(int*)((nint)h + 236) = 0;
         }
         return result;
@@ -1409,20 +1405,20 @@ internal partial class Module
 
     public unsafe static int OutputPinDeliverBeginFlush(CMP4OutputPin* h)
     {
-        COutputQueue* ptr = (COutputQueue*)(*(int*)((nint)h + 236));
-        if (ptr != null)
+        COutputQueue* queue = (COutputQueue*)(*(int*)((nint)h + 236));
+        if (queue != null)
         {
-            OutputQueueBeginFlush(ptr);
+            OutputQueueBeginFlush(queue);
         }
         return 0;
     }
 
     public unsafe static int OutputPinDeliverEndFlush(CMP4OutputPin* h)
     {
-        COutputQueue* ptr = (COutputQueue*)(*(int*)((nint)h + 236));
-        if (ptr != null)
+        COutputQueue* queue = (COutputQueue*)(*(int*)((nint)h + 236));
+        if (queue != null)
         {
-            OutputQueueEndFlush(ptr);
+            OutputQueueEndFlush(queue);
         }
         return 0;
     }
@@ -1434,10 +1430,10 @@ internal partial class Module
     public unsafe static int OutputPinDeliverEndOfStream(CMP4OutputPin* h)
     {
         *(int*)((nint)h + 240) = 1;
-        COutputQueue* ptr = (COutputQueue*)(*(int*)((nint)h + 236));
-        if (ptr != null)
+        COutputQueue* queue = (COutputQueue*)(*(int*)((nint)h + 236));
+        if (queue != null)
         {
-            OutputQueueEndOfStream(ptr);
+            OutputQueueEndOfStream(queue);
         }
         return 0;
     }
@@ -1462,26 +1458,26 @@ internal partial class Module
     /// </summary>
     public unsafe static int OutputPinSetPositions(CMP4OutputPin* h, long* pCurrent, uint dwCurrentFlags, long* pStart, uint dwStopFlags)
     {
-        long num = 0L;
+        long position = 0L;
         dwCurrentFlags = dwCurrentFlags & 3u;
         switch (dwCurrentFlags)
         {
             case 1u:
-                num = *pCurrent;
+                position = *pCurrent;
                 break;
             case 2u:
-                num = *pCurrent;
+                position = *pCurrent;
                 break;
             case 0u:
                 return 1;
         }
-        if (num < 0)
+        if (position < 0)
         {
             return 0;
         }
         // Offset -120 reaches the owning filter from this seeking interface, which lives inside
         // the pin.
-        return FilterSeek((CMP4Filter*)(*(int*)((nint)h - 120)), num);
+        return FilterSeek((CMP4Filter*)(*(int*)((nint)h - 120)), position);
     }
 
     public unsafe static int OutputPinGetPositions(CMP4OutputPin* h, long* pCurrent, long* pStop)
@@ -1521,17 +1517,13 @@ internal partial class Module
     /// </summary>
     public unsafe static int OutputPinGetStopPosition(CMP4OutputPin* h, long* pPosition)
     {
-        int num = *(int*)((nint)h - 120);
-        long num2 = FilterGetDuration((CMP4Filter*)num);
-        *pPosition = num2;
+        *pPosition = FilterGetDuration((CMP4Filter*)(*(int*)((nint)h - 120)));
         return 0;
     }
 
     public unsafe static int OutputPinGetDuration(CMP4OutputPin* h, long* pDuration)
     {
-        int num = *(int*)((nint)h - 120);
-        long num2 = FilterGetDuration((CMP4Filter*)num);
-        *pDuration = num2;
+        *pDuration = FilterGetDuration((CMP4Filter*)(*(int*)((nint)h - 120)));
         return 0;
     }
 
@@ -1560,34 +1552,34 @@ internal partial class Module
     }
 
     /// <summary>
-    /// flag chooses the link slot of ptr that receives the new atom: nonzero uses offset 32, zero
-    /// uses offset 28. All fields of the new atom start at zero, so its child count begins as "not
-    /// yet scanned".
+    /// asChild chooses the link slot of prev that receives the new atom: nonzero uses offset 32,
+    /// zero uses offset 28. All fields of the new atom start at zero, so its child count begins as
+    /// "not yet scanned".
     /// </summary>
-    public unsafe static tAtom* tAllocAtom(tAtom* ptr, byte flag)
+    public unsafe static tAtom* tAllocAtom(tAtom* prev, byte asChild)
     {
-        tAtom* ptr2 = (tAtom*)malloc(36u);
-        if (ptr != null)
+        tAtom* atom = (tAtom*)malloc(36u);
+        if (prev != null)
         {
-            if (flag != 0)
+            if (asChild != 0)
             {
-                *(int*)((nint)ptr + 32) = (int)ptr2;
+                *(int*)((nint)prev + 32) = (int)atom;
             }
             else
             {
-                *(int*)((nint)ptr + 28) = (int)ptr2;
+                *(int*)((nint)prev + 28) = (int)atom;
             }
         }
-        *(int*)((nint)ptr2 + 16) = 0;
-        *(int*)ptr2 = 0;
-        *(int*)((nint)ptr2 + 4) = 0;
-        *(int*)((nint)ptr2 + 8) = 0;
-        *(int*)((nint)ptr2 + 12) = 0;
-        *(int*)((nint)ptr2 + 20) = 0;
-        *(int*)((nint)ptr2 + 24) = 0;
-        *(int*)((nint)ptr2 + 32) = 0;
-        *(int*)((nint)ptr2 + 28) = 0;
-        return ptr2;
+        *(int*)((nint)atom + 16) = 0;
+        *(int*)atom = 0;
+        *(int*)((nint)atom + 4) = 0;
+        *(int*)((nint)atom + 8) = 0;
+        *(int*)((nint)atom + 12) = 0;
+        *(int*)((nint)atom + 20) = 0;
+        *(int*)((nint)atom + 24) = 0;
+        *(int*)((nint)atom + 32) = 0;
+        *(int*)((nint)atom + 28) = 0;
+        return atom;
     }
 
     /// <summary>
@@ -1596,15 +1588,15 @@ internal partial class Module
     /// </summary>
     public unsafe static byte FreeAtomTree(CMP4Filter* h, tAtom* atom)
     {
-        uint num = (uint)(*(int*)((nint)atom + 32));
-        if (num != 0)
+        uint child = (uint)(*(int*)((nint)atom + 32));
+        if (child != 0)
         {
-            FreeAtomTree(h, (tAtom*)num);
+            FreeAtomTree(h, (tAtom*)child);
         }
-        uint num2 = (uint)(*(int*)((nint)atom + 28));
-        if (num2 != 0)
+        uint sibling = (uint)(*(int*)((nint)atom + 28));
+        if (sibling != 0)
         {
-            FreeAtomTree(h, (tAtom*)num2);
+            FreeAtomTree(h, (tAtom*)sibling);
         }
         free(atom);
         return 1;
