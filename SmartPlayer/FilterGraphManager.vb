@@ -288,9 +288,7 @@ Public Class FilterGraphManager
             Return False
         End If
 
-        ' The literal 0 selects the direction overload, so this is the demux input pin, not a
-        ' pin named "0".
-        m_pDemuxInputPin = GetPin(m_pDemuxFilter, 0)
+        m_pDemuxInputPin = GetPin(m_pDemuxFilter, INPUT)
 
         Try
             'Connect the source's output pin to the Demultiplexer input pin

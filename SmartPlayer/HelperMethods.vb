@@ -25,7 +25,7 @@ Module HelperMethods
 
 
         If myKey Is Nothing Then
-            MsgBox("There seems to be problem with SmartPlayer installation. Please install the player for proper operation", 16, _
+            MsgBox("There seems to be problem with SmartPlayer installation. Please install the player for proper operation", MsgBoxStyle.Critical, _
                 "Installation problem")
             Return False
 
@@ -50,14 +50,14 @@ Module HelperMethods
                 Try
                     MkDir("C:\Temp")
                 Catch ex As Exception
-                    MsgBox("Unable to create C:\Temp to store recorded files" & Chr(13) & Chr(10) & " Please set target directory in Tools -> Options", 64, _
+                    MsgBox("Unable to create C:\Temp to store recorded files" & vbCrLf & " Please set target directory in Tools -> Options", MsgBoxStyle.Information, _
                     "GARVAREXPlayer")
                 End Try
             End If
 
             ' The path is stored even if creating the folder failed.
             myKey.SetValue("OutputPath", "C:\Temp\")
-            MsgBox("Recorded files will be stored in C:\Temp." & Chr(13) & Chr(10) & "Target directory can be changed by setting path in Tools -> Options", 64, _
+            MsgBox("Recorded files will be stored in C:\Temp." & vbCrLf & "Target directory can be changed by setting path in Tools -> Options", MsgBoxStyle.Information, _
              "GARVAREXPlayer")
 
 
@@ -213,8 +213,8 @@ Module HelperMethods
             If strPath <> "" Then strPath = Microsoft.VisualBasic.Left(strPath, Len(strPath) - 1)
 
             If ((strPath = "") Or (Dir(strPath, FileAttribute.Directory) = "")) Then
-                MsgBox(strPath & " - path not found" & Chr(13) & Chr(10) & _
-                        "Please set target directory in Tools -> Options", 64, _
+                MsgBox(strPath & " - path not found" & vbCrLf & _
+                        "Please set target directory in Tools -> Options", MsgBoxStyle.Information, _
                            "GARVAREXPlayer")
                 myKey.Close()
                 Return False
@@ -224,8 +224,8 @@ Module HelperMethods
             myKey.Close()
 
         Else
-            MsgBox("Unhandled exception!!" & Chr(13) & Chr(10) & _
-                    "Please close and restart applicaiton", 16, "GARVAREXPlayer")
+            MsgBox("Unhandled exception!!" & vbCrLf & _
+                    "Please close and restart applicaiton", MsgBoxStyle.Critical, "GARVAREXPlayer")
 
 
             Return False
