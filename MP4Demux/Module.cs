@@ -7,129 +7,129 @@ using System.Security;
 internal partial class Module
 {
     [MethodImpl(MethodImplOptions.PreserveSig|MethodImplOptions.Unmanaged)]
-    public extern static void _com_issue_error(int p0);
+    public extern static void _com_issue_error(int hr);
 
     [MethodImpl(MethodImplOptions.PreserveSig|MethodImplOptions.Unmanaged)]
-    public unsafe extern static int InterlockedIncrement(int* p0);
+    public unsafe extern static int InterlockedIncrement(int* target);
 
     [MethodImpl(MethodImplOptions.PreserveSig|MethodImplOptions.Unmanaged)]
-    public unsafe extern static int VariantCopy(tagVARIANT* p0, tagVARIANT* p1);
+    public unsafe extern static int VariantCopy(tagVARIANT* destination, tagVARIANT* source);
 
     [MethodImpl(MethodImplOptions.PreserveSig|MethodImplOptions.Unmanaged)]
-    public unsafe extern static void VariantInit(tagVARIANT* p0);
+    public unsafe extern static void VariantInit(tagVARIANT* variant);
 
     [MethodImpl(MethodImplOptions.PreserveSig|MethodImplOptions.Unmanaged)]
-    public unsafe extern static void delete(void* p0);
+    public unsafe extern static void delete(void* memory);
 
     [MethodImpl(MethodImplOptions.PreserveSig|MethodImplOptions.Unmanaged)]
-    public unsafe extern static void* LocalFree(void* p0);
+    public unsafe extern static void* LocalFree(void* memory);
 
     [MethodImpl(MethodImplOptions.PreserveSig|MethodImplOptions.Unmanaged)]
-    public unsafe extern static void* @new(uint p0);
+    public unsafe extern static void* @new(uint size);
 
     [MethodImpl(MethodImplOptions.PreserveSig|MethodImplOptions.Unmanaged)]
-    public unsafe extern static int InterlockedExchange(int* p0, int p1);
+    public unsafe extern static int InterlockedExchange(int* target, int value);
 
     [MethodImpl(MethodImplOptions.PreserveSig|MethodImplOptions.Unmanaged)]
     public unsafe extern static uint GetACP();
 
     [MethodImpl(MethodImplOptions.PreserveSig|MethodImplOptions.Unmanaged)]
-    public unsafe extern static int GetLocaleInfoA(uint p0, uint p1, sbyte* p2, int p3);
+    public unsafe extern static int GetLocaleInfoA(uint locale, uint infoType, sbyte* data, int dataSize);
 
     [MethodImpl(MethodImplOptions.PreserveSig|MethodImplOptions.Unmanaged)]
     public unsafe extern static uint GetThreadLocale();
 
     [MethodImpl(MethodImplOptions.PreserveSig|MethodImplOptions.Unmanaged)]
-    public unsafe extern static int GetVersionExA(_OSVERSIONINFOA* p0);
+    public unsafe extern static int GetVersionExA(_OSVERSIONINFOA* versionInfo);
 
     [MethodImpl(MethodImplOptions.PreserveSig|MethodImplOptions.Unmanaged)]
-    public unsafe extern static void RaiseException(uint p0, uint p1, uint p2, uint* p3);
+    public unsafe extern static void RaiseException(uint exceptionCode, uint exceptionFlags, uint argumentCount, uint* arguments);
 
     [MethodImpl(MethodImplOptions.PreserveSig|MethodImplOptions.Unmanaged)]
-    public unsafe extern static void _CxxThrowException(void* p0, _s__ThrowInfo* p1);
+    public unsafe extern static void _CxxThrowException(void* exceptionObject, _s__ThrowInfo* throwInfo);
 
     [MethodImpl(MethodImplOptions.PreserveSig|MethodImplOptions.Unmanaged)]
-    public unsafe extern static void InitializeCriticalSection(_RTL_CRITICAL_SECTION* p0);
+    public unsafe extern static void InitializeCriticalSection(_RTL_CRITICAL_SECTION* criticalSection);
 
     [MethodImpl(MethodImplOptions.PreserveSig|MethodImplOptions.Unmanaged)]
-    public unsafe extern static void DeleteCriticalSection(_RTL_CRITICAL_SECTION* p0);
+    public unsafe extern static void DeleteCriticalSection(_RTL_CRITICAL_SECTION* criticalSection);
 
     [MethodImpl(MethodImplOptions.PreserveSig|MethodImplOptions.Unmanaged)]
-    public unsafe extern static uint SysStringByteLen(ushort* p0);
+    public unsafe extern static uint SysStringByteLen(ushort* bstr);
 
     [MethodImpl(MethodImplOptions.PreserveSig|MethodImplOptions.Unmanaged)]
-    public unsafe extern static ushort* SysAllocStringByteLen(sbyte* p0, uint p1);
+    public unsafe extern static ushort* SysAllocStringByteLen(sbyte* text, uint length);
 
     [MethodImpl(MethodImplOptions.PreserveSig|MethodImplOptions.Unmanaged)]
-    public unsafe extern static void free(void* p0);
+    public unsafe extern static void free(void* memory);
 
     [MethodImpl(MethodImplOptions.PreserveSig|MethodImplOptions.Unmanaged)]
-    public unsafe extern static int UnregisterClassA(sbyte* p0, HINSTANCE__* p1);
+    public unsafe extern static int UnregisterClassA(sbyte* className, HINSTANCE__* instance);
 
     [MethodImpl(MethodImplOptions.PreserveSig|MethodImplOptions.Unmanaged)]
     public extern static void UnmanagedRoutine1();
 
     [MethodImpl(MethodImplOptions.PreserveSig|MethodImplOptions.Unmanaged)]
-    public unsafe extern static void EnterCriticalSection(_RTL_CRITICAL_SECTION* p0);
+    public unsafe extern static void EnterCriticalSection(_RTL_CRITICAL_SECTION* criticalSection);
 
     [MethodImpl(MethodImplOptions.PreserveSig|MethodImplOptions.Unmanaged)]
-    public unsafe extern static void LeaveCriticalSection(_RTL_CRITICAL_SECTION* p0);
+    public unsafe extern static void LeaveCriticalSection(_RTL_CRITICAL_SECTION* criticalSection);
 
     [MethodImpl(MethodImplOptions.PreserveSig|MethodImplOptions.Unmanaged)]
-    public extern static int AMovieDllRegisterServer2(int p0);
+    public extern static int AMovieDllRegisterServer2(int registerServer);
 
     [MethodImpl(MethodImplOptions.PreserveSig|MethodImplOptions.Unmanaged)]
-    public unsafe extern static int DllEntryPoint(HINSTANCE__* p0, uint p1, void* p2);
+    public unsafe extern static int DllEntryPoint(HINSTANCE__* instance, uint reason, void* reserved);
 
     [MethodImpl(MethodImplOptions.PreserveSig|MethodImplOptions.Unmanaged)]
-    public unsafe extern static void MediaTypeDestruct(CMediaType* p0);
+    public unsafe extern static void MediaTypeDestruct(CMediaType* mediaType);
 
     [MethodImpl(MethodImplOptions.PreserveSig|MethodImplOptions.Unmanaged)]
-    public unsafe extern static int BaseFilterEnumPins(CBaseFilter* p0, IEnumPins* * p1);
+    public unsafe extern static int BaseFilterEnumPins(CBaseFilter* filter, IEnumPins* * enumerator);
 
     [MethodImpl(MethodImplOptions.PreserveSig|MethodImplOptions.Unmanaged)]
-    public unsafe extern static int BaseFilterPause(CBaseFilter* p0);
+    public unsafe extern static int BaseFilterPause(CBaseFilter* filter);
 
     [MethodImpl(MethodImplOptions.PreserveSig|MethodImplOptions.Unmanaged)]
-    public unsafe extern static int BaseFilterStop(CBaseFilter* p0);
+    public unsafe extern static int BaseFilterStop(CBaseFilter* filter);
 
     [MethodImpl(MethodImplOptions.PreserveSig|MethodImplOptions.Unmanaged)]
-    public unsafe extern static void* malloc(uint p0);
+    public unsafe extern static void* malloc(uint size);
 
     [MethodImpl(MethodImplOptions.PreserveSig|MethodImplOptions.Unmanaged)]
-    public unsafe extern static int CopyRect(tagRECT* p0, tagRECT* p1);
+    public unsafe extern static int CopyRect(tagRECT* destination, tagRECT* source);
 
     [MethodImpl(MethodImplOptions.PreserveSig|MethodImplOptions.Unmanaged)]
-    public unsafe extern static int SetRect(tagRECT* p0, int p1, int p2, int p3, int p4);
+    public unsafe extern static int SetRect(tagRECT* rect, int left, int top, int right, int bottom);
 
     [MethodImpl(MethodImplOptions.PreserveSig|MethodImplOptions.Unmanaged)]
-    public unsafe extern static byte* MediaTypeAllocFormatBuffer(CMediaType* p0, uint p1);
+    public unsafe extern static byte* MediaTypeAllocFormatBuffer(CMediaType* mediaType, uint length);
 
     [MethodImpl(MethodImplOptions.PreserveSig|MethodImplOptions.Unmanaged)]
-    public unsafe extern static void MediaTypeSetSampleSize(CMediaType* p0, uint p1);
+    public unsafe extern static void MediaTypeSetSampleSize(CMediaType* mediaType, uint size);
 
     [MethodImpl(MethodImplOptions.PreserveSig|MethodImplOptions.Unmanaged)]
-    public unsafe extern static void MediaTypeSetTemporalCompression(CMediaType* p0, int p1);
+    public unsafe extern static void MediaTypeSetTemporalCompression(CMediaType* mediaType, int compressed);
 
     [MethodImpl(MethodImplOptions.PreserveSig|MethodImplOptions.Unmanaged)]
-    public unsafe extern static void MediaTypeSetType(CMediaType* p0, _GUID* p1);
+    public unsafe extern static void MediaTypeSetType(CMediaType* mediaType, _GUID* guid);
 
     [MethodImpl(MethodImplOptions.PreserveSig|MethodImplOptions.Unmanaged)]
-    public unsafe extern static void MediaTypeSetSubtype(CMediaType* p0, _GUID* p1);
+    public unsafe extern static void MediaTypeSetSubtype(CMediaType* mediaType, _GUID* guid);
 
     [MethodImpl(MethodImplOptions.PreserveSig|MethodImplOptions.Unmanaged)]
-    public unsafe extern static void MediaTypeSetFormatType(CMediaType* p0, _GUID* p1);
-
-    [SpecialName]
-    [MethodImpl(MethodImplOptions.PreserveSig|MethodImplOptions.Unmanaged)]
-    public unsafe extern static CMediaType* MediaTypeConstruct(CMediaType* p0);
+    public unsafe extern static void MediaTypeSetFormatType(CMediaType* mediaType, _GUID* guid);
 
     [SpecialName]
     [MethodImpl(MethodImplOptions.PreserveSig|MethodImplOptions.Unmanaged)]
-    public unsafe extern static CBaseFilter* BaseFilterConstruct(CBaseFilter* p0, sbyte* p1, IUnknown* p2, CCritSec* p3, _GUID* p4, int* p5);
+    public unsafe extern static CMediaType* MediaTypeConstruct(CMediaType* mediaType);
+
+    [SpecialName]
+    [MethodImpl(MethodImplOptions.PreserveSig|MethodImplOptions.Unmanaged)]
+    public unsafe extern static CBaseFilter* BaseFilterConstruct(CBaseFilter* filter, sbyte* name, IUnknown* outer, CCritSec* criticalSection, _GUID* classId, int* hr);
 
     [MethodImpl(MethodImplOptions.PreserveSig|MethodImplOptions.Unmanaged)]
-    public unsafe extern static void BaseFilterDestruct(CBaseFilter* p0);
+    public unsafe extern static void BaseFilterDestruct(CBaseFilter* filter);
 
     [MethodImpl(MethodImplOptions.PreserveSig|MethodImplOptions.Unmanaged)]
     public unsafe extern static void UnmanagedRoutine2(void* p0);
@@ -138,116 +138,116 @@ internal partial class Module
     public extern static void UnmanagedRoutine3();
 
     [MethodImpl(MethodImplOptions.PreserveSig|MethodImplOptions.Unmanaged)]
-    public unsafe extern static int memcmp(void* p0, void* p1, uint p2);
+    public unsafe extern static int memcmp(void* first, void* second, uint count);
 
     [MethodImpl(MethodImplOptions.PreserveSig|MethodImplOptions.Unmanaged)]
-    public unsafe extern static int CloseHandle(void* p0);
+    public unsafe extern static int CloseHandle(void* handle);
 
     [MethodImpl(MethodImplOptions.PreserveSig|MethodImplOptions.Unmanaged)]
-    public unsafe extern static uint WaitForSingleObject(void* p0, uint p1);
+    public unsafe extern static uint WaitForSingleObject(void* handle, uint milliseconds);
 
     [MethodImpl(MethodImplOptions.PreserveSig|MethodImplOptions.Unmanaged)]
-    public unsafe extern static int BaseInputPinActive(CBaseInputPin* p0);
+    public unsafe extern static int BaseInputPinActive(CBaseInputPin* pin);
 
     [MethodImpl(MethodImplOptions.PreserveSig|MethodImplOptions.Unmanaged)]
-    public unsafe extern static int BaseInputPinInactive(CBaseInputPin* p0);
+    public unsafe extern static int BaseInputPinInactive(CBaseInputPin* pin);
 
     [MethodImpl(MethodImplOptions.PreserveSig|MethodImplOptions.Unmanaged)]
-    public unsafe extern static int BasePinSetMediaType(CBasePin* p0, CMediaType* p1);
+    public unsafe extern static int BasePinSetMediaType(CBasePin* pin, CMediaType* mediaType);
 
     [MethodImpl(MethodImplOptions.PreserveSig|MethodImplOptions.Unmanaged)]
-    public unsafe extern static uint ThreadCallWorker(CAMThread* p0, uint p1);
+    public unsafe extern static uint ThreadCallWorker(CAMThread* thread, uint request);
 
     [MethodImpl(MethodImplOptions.PreserveSig|MethodImplOptions.Unmanaged)]
-    public unsafe extern static int ThreadCreate(CAMThread* p0);
+    public unsafe extern static int ThreadCreate(CAMThread* thread);
 
     [MethodImpl(MethodImplOptions.PreserveSig|MethodImplOptions.Unmanaged)]
-    public unsafe extern static void ThreadReply(CAMThread* p0, uint p1);
+    public unsafe extern static void ThreadReply(CAMThread* thread, uint result);
 
     [MethodImpl(MethodImplOptions.PreserveSig|MethodImplOptions.Unmanaged)]
-    public unsafe extern static uint ThreadGetRequest(CAMThread* p0);
+    public unsafe extern static uint ThreadGetRequest(CAMThread* thread);
 
     [MethodImpl(MethodImplOptions.PreserveSig|MethodImplOptions.Unmanaged)]
     public unsafe extern static uint GetCurrentThreadId();
 
     [MethodImpl(MethodImplOptions.PreserveSig|MethodImplOptions.Unmanaged)]
-    public unsafe extern static int BaseInputPinNotify(CBaseInputPin* p0, tagQuality* p1);
+    public unsafe extern static int BaseInputPinNotify(CBaseInputPin* pin, tagQuality* quality);
 
     [MethodImpl(MethodImplOptions.PreserveSig|MethodImplOptions.Unmanaged)]
-    public unsafe extern static int BasePinReceiveConnection(CBasePin* p0, IPin* p1, _AMMediaType* p2);
+    public unsafe extern static int BasePinReceiveConnection(CBasePin* pin, IPin* connector, _AMMediaType* mediaType);
 
     [MethodImpl(MethodImplOptions.PreserveSig|MethodImplOptions.Unmanaged)]
-    public unsafe extern static void BaseInputPinDestruct(CBaseInputPin* p0);
+    public unsafe extern static void BaseInputPinDestruct(CBaseInputPin* pin);
 
     [MethodImpl(MethodImplOptions.PreserveSig|MethodImplOptions.Unmanaged)]
-    public unsafe extern static void ThreadDestruct(CAMThread* p0);
+    public unsafe extern static void ThreadDestruct(CAMThread* thread);
 
     [MethodImpl(MethodImplOptions.PreserveSig|MethodImplOptions.Unmanaged)]
-    public unsafe extern static int BasePinCheckConnect(CBasePin* p0, IPin* p1);
+    public unsafe extern static int BasePinCheckConnect(CBasePin* pin, IPin* connector);
 
     [MethodImpl(MethodImplOptions.PreserveSig|MethodImplOptions.Unmanaged)]
-    public unsafe extern static int BaseInputPinBreakConnect(CBaseInputPin* p0);
-
-    [SpecialName]
-    [MethodImpl(MethodImplOptions.PreserveSig|MethodImplOptions.Unmanaged)]
-    public unsafe extern static CAMThread* ThreadConstruct(CAMThread* p0);
+    public unsafe extern static int BaseInputPinBreakConnect(CBaseInputPin* pin);
 
     [SpecialName]
     [MethodImpl(MethodImplOptions.PreserveSig|MethodImplOptions.Unmanaged)]
-    public unsafe extern static CBaseInputPin* BaseInputPinConstruct(CBaseInputPin* p0, sbyte* p1, CBaseFilter* p2, CCritSec* p3, int* p4, ushort* p5);
+    public unsafe extern static CAMThread* ThreadConstruct(CAMThread* thread);
+
+    [SpecialName]
+    [MethodImpl(MethodImplOptions.PreserveSig|MethodImplOptions.Unmanaged)]
+    public unsafe extern static CBaseInputPin* BaseInputPinConstruct(CBaseInputPin* pin, sbyte* objectName, CBaseFilter* filter, CCritSec* criticalSection, int* hr, ushort* pinName);
 
     [MethodImpl(MethodImplOptions.PreserveSig|MethodImplOptions.Unmanaged)]
     public extern static void UnmanagedRoutine4();
 
     [MethodImpl(MethodImplOptions.PreserveSig|MethodImplOptions.Unmanaged)]
-    public unsafe extern static void BasePinDestruct(CBasePin* p0);
+    public unsafe extern static void BasePinDestruct(CBasePin* pin);
 
     [MethodImpl(MethodImplOptions.PreserveSig|MethodImplOptions.Unmanaged)]
-    public unsafe extern static int MediaTypeEquals(CMediaType* p0, CMediaType* p1);
+    public unsafe extern static int MediaTypeEquals(CMediaType* mediaType, CMediaType* other);
 
     [MethodImpl(MethodImplOptions.PreserveSig|MethodImplOptions.Unmanaged)]
-    public unsafe extern static CMediaType* MediaTypeAssign(CMediaType* p0, CMediaType* p1);
+    public unsafe extern static CMediaType* MediaTypeAssign(CMediaType* mediaType, CMediaType* source);
 
     [MethodImpl(MethodImplOptions.PreserveSig|MethodImplOptions.Unmanaged)]
-    public unsafe extern static void OutputQueueDestruct(COutputQueue* p0);
+    public unsafe extern static void OutputQueueDestruct(COutputQueue* queue);
 
     [MethodImpl(MethodImplOptions.PreserveSig|MethodImplOptions.Unmanaged)]
-    public unsafe extern static int BaseOutputPinBreakConnect(CBaseOutputPin* p0);
+    public unsafe extern static int BaseOutputPinBreakConnect(CBaseOutputPin* pin);
 
     [MethodImpl(MethodImplOptions.PreserveSig|MethodImplOptions.Unmanaged)]
-    public unsafe extern static void OutputQueueBeginFlush(COutputQueue* p0);
+    public unsafe extern static void OutputQueueBeginFlush(COutputQueue* queue);
 
     [MethodImpl(MethodImplOptions.PreserveSig|MethodImplOptions.Unmanaged)]
-    public unsafe extern static void OutputQueueEndFlush(COutputQueue* p0);
+    public unsafe extern static void OutputQueueEndFlush(COutputQueue* queue);
 
     [MethodImpl(MethodImplOptions.PreserveSig|MethodImplOptions.Unmanaged)]
-    public unsafe extern static void OutputQueueEndOfStream(COutputQueue* p0);
+    public unsafe extern static void OutputQueueEndOfStream(COutputQueue* queue);
 
     [MethodImpl(MethodImplOptions.PreserveSig|MethodImplOptions.Unmanaged)]
-    public unsafe extern static int BasePinNonDelegatingQueryInterface(CBasePin* p0, _GUID* p1, void* * p2);
+    public unsafe extern static int BasePinNonDelegatingQueryInterface(CBasePin* pin, _GUID* iid, void* * result);
 
     [MethodImpl(MethodImplOptions.PreserveSig|MethodImplOptions.Unmanaged)]
-    public unsafe extern static int GetInterface(IUnknown* p0, void* * p1);
-
-    [SpecialName]
-    [MethodImpl(MethodImplOptions.PreserveSig|MethodImplOptions.Unmanaged)]
-    public unsafe extern static CBaseOutputPin* BaseOutputPinConstruct(CBaseOutputPin* p0, sbyte* p1, CBaseFilter* p2, CCritSec* p3, int* p4, ushort* p5);
+    public unsafe extern static int GetInterface(IUnknown* unknown, void* * result);
 
     [SpecialName]
     [MethodImpl(MethodImplOptions.PreserveSig|MethodImplOptions.Unmanaged)]
-    public unsafe extern static COutputQueue* OutputQueueConstruct(COutputQueue* p0, IPin* p1, int* p2, int p3, int p4, int p5, int p6, int p7, uint p8, bool p9);
+    public unsafe extern static CBaseOutputPin* BaseOutputPinConstruct(CBaseOutputPin* pin, sbyte* objectName, CBaseFilter* filter, CCritSec* criticalSection, int* hr, ushort* pinName);
+
+    [SpecialName]
+    [MethodImpl(MethodImplOptions.PreserveSig|MethodImplOptions.Unmanaged)]
+    public unsafe extern static COutputQueue* OutputQueueConstruct(COutputQueue* queue, IPin* inputPin, int* hr, int autoDetect, int useQueue, int batchSize, int batchExact, int listSize, uint priority, bool flushingOptimization);
 
     [MethodImpl(MethodImplOptions.PreserveSig|MethodImplOptions.Unmanaged)]
-    public unsafe extern static int BaseOutputPinActive(CBaseOutputPin* p0);
+    public unsafe extern static int BaseOutputPinActive(CBaseOutputPin* pin);
 
     [MethodImpl(MethodImplOptions.PreserveSig|MethodImplOptions.Unmanaged)]
-    public unsafe extern static int OutputQueueReceive(COutputQueue* p0, IMediaSample* p1);
+    public unsafe extern static int OutputQueueReceive(COutputQueue* queue, IMediaSample* sample);
 
     [MethodImpl(MethodImplOptions.PreserveSig|MethodImplOptions.Unmanaged)]
     public extern static void UnmanagedRoutine5();
 
     [MethodImpl(MethodImplOptions.PreserveSig|MethodImplOptions.Unmanaged)]
-    public extern static void exit(int p0);
+    public extern static void exit(int status);
 
     [MethodImpl(MethodImplOptions.PreserveSig|MethodImplOptions.Unmanaged)]
     public extern static void UnmanagedRoutine6();
@@ -256,37 +256,37 @@ internal partial class Module
     public unsafe extern static int UnmanagedRoutine7(void* p0, uint p1, void* p2);
 
     [MethodImpl(MethodImplOptions.PreserveSig|MethodImplOptions.Unmanaged)]
-    public unsafe extern static void ExpGolombLoadNextByte(CExpGolomb* p0);
+    public unsafe extern static void ExpGolombLoadNextByte(CExpGolomb* expGolomb);
 
     [MethodImpl(MethodImplOptions.PreserveSig|MethodImplOptions.Unmanaged)]
-    public unsafe extern static int ExpGolombReadBits(CExpGolomb* p0, int p1);
+    public unsafe extern static int ExpGolombReadBits(CExpGolomb* expGolomb, int count);
 
     [MethodImpl(MethodImplOptions.PreserveSig|MethodImplOptions.Unmanaged)]
-    public unsafe extern static void FilterScanChildAtoms(CMP4Filter* p0, tAtom* p1, uint p2);
+    public unsafe extern static void FilterScanChildAtoms(CMP4Filter* filter, tAtom* atom, uint p2);
 
     [MethodImpl(MethodImplOptions.PreserveSig|MethodImplOptions.Unmanaged)]
-    public unsafe extern static void InputPinReadBytes(CMP4InputPin* p0, uint p1, uint p2, byte* p3);
+    public unsafe extern static void InputPinReadBytes(CMP4InputPin* pin, uint offset, uint count, byte* buffer);
 
     [MethodImpl(MethodImplOptions.PreserveSig|MethodImplOptions.Unmanaged)]
-    public unsafe extern static CMP4Filter* FilterConstruct(CMP4Filter* p0, IUnknown* p1, int* p2);
+    public unsafe extern static CMP4Filter* FilterConstruct(CMP4Filter* filter, IUnknown* outer, int* hr);
 
     [MethodImpl(MethodImplOptions.PreserveSig|MethodImplOptions.Unmanaged)]
-    public unsafe extern static int FilterSeek(CMP4Filter* p0, long p1);
+    public unsafe extern static int FilterSeek(CMP4Filter* filter, long position);
 
     [MethodImpl(MethodImplOptions.PreserveSig|MethodImplOptions.Unmanaged)]
-    public unsafe extern static void FilterDeliverEndOfStream(CMP4Filter* p0);
+    public unsafe extern static void FilterDeliverEndOfStream(CMP4Filter* filter);
 
     [MethodImpl(MethodImplOptions.PreserveSig|MethodImplOptions.Unmanaged)]
-    public unsafe extern static void FilterParseFile(CMP4Filter* p0);
+    public unsafe extern static void FilterParseFile(CMP4Filter* filter);
 
     [MethodImpl(MethodImplOptions.PreserveSig|MethodImplOptions.Unmanaged)]
-    public unsafe extern static void InputPinStart(CMP4InputPin* p0);
+    public unsafe extern static void InputPinStart(CMP4InputPin* pin);
 
     [MethodImpl(MethodImplOptions.PreserveSig|MethodImplOptions.Unmanaged)]
-    public unsafe extern static void InputPinExit(CMP4InputPin* p0);
+    public unsafe extern static void InputPinExit(CMP4InputPin* pin);
 
     [MethodImpl(MethodImplOptions.PreserveSig|MethodImplOptions.Unmanaged)]
-    public extern static void AtlThrow(int p0);
+    public extern static void AtlThrow(int hr);
 
     /// <summary>
     /// Only failing HRESULTs (negative values) throw. S_FALSE and other success codes pass through.

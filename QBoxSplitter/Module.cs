@@ -3,69 +3,69 @@ internal partial class Module
     [System.Runtime.CompilerServices.MethodImpl(System.Runtime.CompilerServices.MethodImplOptions.Unmanaged | System.Runtime.CompilerServices.MethodImplOptions.PreserveSig)]
     [System.Security.SuppressUnmanagedCodeSecurity()]
     public static extern void _com_issue_error(
-        int p0);
+        int hr);
 
     [System.Runtime.CompilerServices.MethodImpl(System.Runtime.CompilerServices.MethodImplOptions.Unmanaged | System.Runtime.CompilerServices.MethodImplOptions.PreserveSig)]
     [System.Security.SuppressUnmanagedCodeSecurity()]
     public static unsafe extern int InterlockedIncrement(
-        int* p0);
+        int* target);
 
     [System.Runtime.CompilerServices.MethodImpl(System.Runtime.CompilerServices.MethodImplOptions.Unmanaged | System.Runtime.CompilerServices.MethodImplOptions.PreserveSig)]
     [System.Security.SuppressUnmanagedCodeSecurity()]
     public static unsafe extern int VariantCopy(
-        tagVARIANT* p0,
-        tagVARIANT* p1);
+        tagVARIANT* destination,
+        tagVARIANT* source);
 
     [System.Runtime.CompilerServices.MethodImpl(System.Runtime.CompilerServices.MethodImplOptions.Unmanaged | System.Runtime.CompilerServices.MethodImplOptions.PreserveSig)]
     [System.Security.SuppressUnmanagedCodeSecurity()]
     public static unsafe extern void VariantInit(
-        tagVARIANT* p0);
+        tagVARIANT* variant);
 
     [System.Runtime.CompilerServices.MethodImpl(System.Runtime.CompilerServices.MethodImplOptions.Unmanaged | System.Runtime.CompilerServices.MethodImplOptions.PreserveSig)]
     [System.Security.SuppressUnmanagedCodeSecurity()]
     public static unsafe extern void delete(
-        void* p0);
+        void* memory);
 
     [System.Runtime.CompilerServices.MethodImpl(System.Runtime.CompilerServices.MethodImplOptions.Unmanaged | System.Runtime.CompilerServices.MethodImplOptions.PreserveSig)]
     [System.Security.SuppressUnmanagedCodeSecurity()]
     public static unsafe extern void* LocalFree(
-        void* p0);
+        void* memory);
 
     [System.Runtime.CompilerServices.MethodImpl(System.Runtime.CompilerServices.MethodImplOptions.Unmanaged | System.Runtime.CompilerServices.MethodImplOptions.PreserveSig)]
     [System.Security.SuppressUnmanagedCodeSecurity()]
     public static unsafe extern void* @new(
-        uint p0);
+        uint size);
 
     [System.Runtime.CompilerServices.MethodImpl(System.Runtime.CompilerServices.MethodImplOptions.Unmanaged | System.Runtime.CompilerServices.MethodImplOptions.PreserveSig)]
     [System.Security.SuppressUnmanagedCodeSecurity()]
     public static unsafe extern int MessageBoxA(
-        HWND__* p0,
-        sbyte* p1,
-        sbyte* p2,
-        uint p3);
+        HWND__* window,
+        sbyte* text,
+        sbyte* caption,
+        uint type);
 
     [System.Runtime.CompilerServices.MethodImpl(System.Runtime.CompilerServices.MethodImplOptions.Unmanaged | System.Runtime.CompilerServices.MethodImplOptions.PreserveSig)]
     [System.Security.SuppressUnmanagedCodeSecurity()]
     public static unsafe extern int memcmp(
-        void* p0,
-        void* p1,
-        uint p2);
+        void* first,
+        void* second,
+        uint count);
 
     [System.Runtime.CompilerServices.MethodImpl(System.Runtime.CompilerServices.MethodImplOptions.Unmanaged | System.Runtime.CompilerServices.MethodImplOptions.PreserveSig)]
     [System.Security.SuppressUnmanagedCodeSecurity()]
     public static unsafe extern void EnterCriticalSection(
-        _RTL_CRITICAL_SECTION* p0);
+        _RTL_CRITICAL_SECTION* criticalSection);
 
     [System.Runtime.CompilerServices.MethodImpl(System.Runtime.CompilerServices.MethodImplOptions.Unmanaged | System.Runtime.CompilerServices.MethodImplOptions.PreserveSig)]
     [System.Security.SuppressUnmanagedCodeSecurity()]
     public static unsafe extern void LeaveCriticalSection(
-        _RTL_CRITICAL_SECTION* p0);
+        _RTL_CRITICAL_SECTION* criticalSection);
 
     [System.Runtime.CompilerServices.MethodImpl(System.Runtime.CompilerServices.MethodImplOptions.Unmanaged | System.Runtime.CompilerServices.MethodImplOptions.PreserveSig)]
     [System.Security.SuppressUnmanagedCodeSecurity()]
     public static unsafe extern int InterlockedExchange(
-        int* p0,
-        int p1);
+        int* target,
+        int value);
 
     [System.Runtime.CompilerServices.MethodImpl(System.Runtime.CompilerServices.MethodImplOptions.Unmanaged | System.Runtime.CompilerServices.MethodImplOptions.PreserveSig)]
     [System.Security.SuppressUnmanagedCodeSecurity()]
@@ -74,10 +74,10 @@ internal partial class Module
     [System.Runtime.CompilerServices.MethodImpl(System.Runtime.CompilerServices.MethodImplOptions.Unmanaged | System.Runtime.CompilerServices.MethodImplOptions.PreserveSig)]
     [System.Security.SuppressUnmanagedCodeSecurity()]
     public static unsafe extern int GetLocaleInfoA(
-        uint p0,
-        uint p1,
-        sbyte* p2,
-        int p3);
+        uint locale,
+        uint infoType,
+        sbyte* data,
+        int dataSize);
 
     [System.Runtime.CompilerServices.MethodImpl(System.Runtime.CompilerServices.MethodImplOptions.Unmanaged | System.Runtime.CompilerServices.MethodImplOptions.PreserveSig)]
     [System.Security.SuppressUnmanagedCodeSecurity()]
@@ -86,193 +86,193 @@ internal partial class Module
     [System.Runtime.CompilerServices.MethodImpl(System.Runtime.CompilerServices.MethodImplOptions.Unmanaged | System.Runtime.CompilerServices.MethodImplOptions.PreserveSig)]
     [System.Security.SuppressUnmanagedCodeSecurity()]
     public static unsafe extern int GetVersionExA(
-        _OSVERSIONINFOA* p0);
+        _OSVERSIONINFOA* versionInfo);
 
     [System.Runtime.CompilerServices.MethodImpl(System.Runtime.CompilerServices.MethodImplOptions.Unmanaged | System.Runtime.CompilerServices.MethodImplOptions.PreserveSig)]
     [System.Security.SuppressUnmanagedCodeSecurity()]
     public static unsafe extern void RaiseException(
-        uint p0,
-        uint p1,
-        uint p2,
-        uint* p3);
+        uint exceptionCode,
+        uint exceptionFlags,
+        uint argumentCount,
+        uint* arguments);
 
     [System.Runtime.CompilerServices.MethodImpl(System.Runtime.CompilerServices.MethodImplOptions.Unmanaged | System.Runtime.CompilerServices.MethodImplOptions.PreserveSig)]
     [System.Security.SuppressUnmanagedCodeSecurity()]
     public static unsafe extern void _CxxThrowException(
-        void* p0,
-        _s__ThrowInfo* p1);
+        void* exceptionObject,
+        _s__ThrowInfo* throwInfo);
 
     [System.Runtime.CompilerServices.MethodImpl(System.Runtime.CompilerServices.MethodImplOptions.Unmanaged | System.Runtime.CompilerServices.MethodImplOptions.PreserveSig)]
     [System.Security.SuppressUnmanagedCodeSecurity()]
     public static unsafe extern void InitializeCriticalSection(
-        _RTL_CRITICAL_SECTION* p0);
+        _RTL_CRITICAL_SECTION* criticalSection);
 
     [System.Runtime.CompilerServices.MethodImpl(System.Runtime.CompilerServices.MethodImplOptions.Unmanaged | System.Runtime.CompilerServices.MethodImplOptions.PreserveSig)]
     [System.Security.SuppressUnmanagedCodeSecurity()]
     public static unsafe extern void DeleteCriticalSection(
-        _RTL_CRITICAL_SECTION* p0);
+        _RTL_CRITICAL_SECTION* criticalSection);
 
     [System.Runtime.CompilerServices.MethodImpl(System.Runtime.CompilerServices.MethodImplOptions.Unmanaged | System.Runtime.CompilerServices.MethodImplOptions.PreserveSig)]
     [System.Security.SuppressUnmanagedCodeSecurity()]
     public static unsafe extern uint SysStringByteLen(
-        ushort* p0);
+        ushort* bstr);
 
     [System.Runtime.CompilerServices.MethodImpl(System.Runtime.CompilerServices.MethodImplOptions.Unmanaged | System.Runtime.CompilerServices.MethodImplOptions.PreserveSig)]
     [System.Security.SuppressUnmanagedCodeSecurity()]
     public static unsafe extern ushort* SysAllocStringByteLen(
-        sbyte* p0,
-        uint p1);
+        sbyte* text,
+        uint length);
 
     [System.Runtime.CompilerServices.MethodImpl(System.Runtime.CompilerServices.MethodImplOptions.Unmanaged | System.Runtime.CompilerServices.MethodImplOptions.PreserveSig)]
     [System.Security.SuppressUnmanagedCodeSecurity()]
     public static unsafe extern void* memmove(
-        void* p0,
-        void* p1,
-        uint p2);
+        void* destination,
+        void* source,
+        uint count);
 
     [System.Runtime.CompilerServices.MethodImpl(System.Runtime.CompilerServices.MethodImplOptions.Unmanaged | System.Runtime.CompilerServices.MethodImplOptions.PreserveSig)]
     [System.Security.SuppressUnmanagedCodeSecurity()]
     public static unsafe extern void CBasePin_Destruct(
-        CBasePin* p0);
+        CBasePin* pin);
 
     [System.Runtime.CompilerServices.MethodImpl(System.Runtime.CompilerServices.MethodImplOptions.Unmanaged | System.Runtime.CompilerServices.MethodImplOptions.PreserveSig)]
     [System.Security.SuppressUnmanagedCodeSecurity()]
     public static unsafe extern void CMediaType_Destruct(
-        CMediaType* p0);
+        CMediaType* mediaType);
 
     [System.Runtime.CompilerServices.MethodImpl(System.Runtime.CompilerServices.MethodImplOptions.Unmanaged | System.Runtime.CompilerServices.MethodImplOptions.PreserveSig)]
     [System.Security.SuppressUnmanagedCodeSecurity()]
     public static unsafe extern int CMediaType_Equals(
-        CMediaType* p0,
-        CMediaType* p1);
+        CMediaType* mediaType,
+        CMediaType* other);
 
     [System.Runtime.CompilerServices.MethodImpl(System.Runtime.CompilerServices.MethodImplOptions.Unmanaged | System.Runtime.CompilerServices.MethodImplOptions.PreserveSig)]
     [System.Security.SuppressUnmanagedCodeSecurity()]
     public static unsafe extern CMediaType* CMediaType_Assign(
-        CMediaType* p0,
-        CMediaType* p1);
+        CMediaType* mediaType,
+        CMediaType* source);
 
     [System.Runtime.CompilerServices.MethodImpl(System.Runtime.CompilerServices.MethodImplOptions.Unmanaged | System.Runtime.CompilerServices.MethodImplOptions.PreserveSig)]
     [System.Security.SuppressUnmanagedCodeSecurity()]
     public static unsafe extern int CBasePin_NonDelegatingQueryInterface(
-        CBasePin* p0,
-        _GUID* p1,
-        void** p2);
+        CBasePin* pin,
+        _GUID* iid,
+        void** result);
 
     [System.Runtime.CompilerServices.MethodImpl(System.Runtime.CompilerServices.MethodImplOptions.Unmanaged | System.Runtime.CompilerServices.MethodImplOptions.PreserveSig)]
     [System.Security.SuppressUnmanagedCodeSecurity()]
     public static unsafe extern int GetInterface(
-        IUnknown* p0,
-        void** p1);
+        IUnknown* unknown,
+        void** result);
 
     [System.Runtime.CompilerServices.MethodImpl(System.Runtime.CompilerServices.MethodImplOptions.Unmanaged | System.Runtime.CompilerServices.MethodImplOptions.PreserveSig)]
     [System.Security.SuppressUnmanagedCodeSecurity()]
     public static unsafe extern void COutputQueue_Destruct(
-        COutputQueue* p0);
+        COutputQueue* queue);
 
     [System.Runtime.CompilerServices.MethodImpl(System.Runtime.CompilerServices.MethodImplOptions.Unmanaged | System.Runtime.CompilerServices.MethodImplOptions.PreserveSig)]
     [System.Security.SuppressUnmanagedCodeSecurity()]
     public static unsafe extern int CBaseOutputPin_Inactive(
-        CBaseOutputPin* p0);
+        CBaseOutputPin* pin);
 
     [System.Runtime.CompilerServices.MethodImpl(System.Runtime.CompilerServices.MethodImplOptions.Unmanaged | System.Runtime.CompilerServices.MethodImplOptions.PreserveSig)]
     [System.Security.SuppressUnmanagedCodeSecurity()]
     public static unsafe extern void COutputQueue_EOS(
-        COutputQueue* p0);
+        COutputQueue* queue);
 
     [System.Runtime.CompilerServices.MethodImpl(System.Runtime.CompilerServices.MethodImplOptions.Unmanaged | System.Runtime.CompilerServices.MethodImplOptions.PreserveSig)]
     [System.Security.SuppressUnmanagedCodeSecurity()]
     public static unsafe extern void COutputQueue_BeginFlush(
-        COutputQueue* p0);
+        COutputQueue* queue);
 
     [System.Runtime.CompilerServices.MethodImpl(System.Runtime.CompilerServices.MethodImplOptions.Unmanaged | System.Runtime.CompilerServices.MethodImplOptions.PreserveSig)]
     [System.Security.SuppressUnmanagedCodeSecurity()]
     public static unsafe extern void COutputQueue_EndFlush(
-        COutputQueue* p0);
+        COutputQueue* queue);
 
     [System.Runtime.CompilerServices.MethodImpl(System.Runtime.CompilerServices.MethodImplOptions.Unmanaged | System.Runtime.CompilerServices.MethodImplOptions.PreserveSig)]
     [System.Security.SuppressUnmanagedCodeSecurity()]
     public static unsafe extern void free(
-        void* p0);
+        void* memory);
 
     [System.Runtime.CompilerServices.MethodImpl(System.Runtime.CompilerServices.MethodImplOptions.Unmanaged | System.Runtime.CompilerServices.MethodImplOptions.PreserveSig)]
     [System.Security.SuppressUnmanagedCodeSecurity()]
     public static unsafe extern int UnregisterClassA(
-        sbyte* p0,
-        HINSTANCE__* p1);
+        sbyte* className,
+        HINSTANCE__* instance);
 
     [System.Runtime.CompilerServices.MethodImpl(System.Runtime.CompilerServices.MethodImplOptions.Unmanaged | System.Runtime.CompilerServices.MethodImplOptions.PreserveSig)]
     [System.Runtime.CompilerServices.SpecialName()]
     [System.Security.SuppressUnmanagedCodeSecurity()]
     public static unsafe extern CMediaType* CMediaType_Construct(
-        CMediaType* p0);
+        CMediaType* mediaType);
 
     [System.Runtime.CompilerServices.MethodImpl(System.Runtime.CompilerServices.MethodImplOptions.Unmanaged | System.Runtime.CompilerServices.MethodImplOptions.PreserveSig)]
     [System.Runtime.CompilerServices.SpecialName()]
     [System.Security.SuppressUnmanagedCodeSecurity()]
     public static unsafe extern CBaseOutputPin* CBaseOutputPin_Construct(
-        CBaseOutputPin* p0,
-        sbyte* p1,
-        CBaseFilter* p2,
-        CCritSec* p3,
-        int* p4,
-        ushort* p5);
+        CBaseOutputPin* pin,
+        sbyte* objectName,
+        CBaseFilter* filter,
+        CCritSec* criticalSection,
+        int* hr,
+        ushort* pinName);
 
     [System.Runtime.CompilerServices.MethodImpl(System.Runtime.CompilerServices.MethodImplOptions.Unmanaged | System.Runtime.CompilerServices.MethodImplOptions.PreserveSig)]
     [System.Security.SuppressUnmanagedCodeSecurity()]
     public static unsafe extern void CBaseOutputPin_Free(
-        void* p0);
+        void* memory);
 
     [System.Runtime.CompilerServices.MethodImpl(System.Runtime.CompilerServices.MethodImplOptions.Unmanaged | System.Runtime.CompilerServices.MethodImplOptions.PreserveSig)]
     [System.Runtime.CompilerServices.SpecialName()]
     [System.Security.SuppressUnmanagedCodeSecurity()]
     public static unsafe extern COutputQueue* COutputQueue_Construct(
-        COutputQueue* p0,
-        IPin* p1,
-        int* p2,
-        int p3,
-        int p4,
-        int p5,
-        int p6,
-        int p7,
-        uint p8,
-        bool p9);
+        COutputQueue* queue,
+        IPin* inputPin,
+        int* hr,
+        int autoDetect,
+        int useQueue,
+        int batchSize,
+        int batchExact,
+        int listSize,
+        uint priority,
+        bool flushingOptimization);
 
     [System.Runtime.CompilerServices.MethodImpl(System.Runtime.CompilerServices.MethodImplOptions.Unmanaged | System.Runtime.CompilerServices.MethodImplOptions.PreserveSig)]
     [System.Security.SuppressUnmanagedCodeSecurity()]
     public static unsafe extern int CBaseOutputPin_Active(
-        CBaseOutputPin* p0);
+        CBaseOutputPin* pin);
 
     [System.Runtime.CompilerServices.MethodImpl(System.Runtime.CompilerServices.MethodImplOptions.Unmanaged | System.Runtime.CompilerServices.MethodImplOptions.PreserveSig)]
     [System.Security.SuppressUnmanagedCodeSecurity()]
     public static unsafe extern int COutputQueue_Receive(
-        COutputQueue* p0,
-        IMediaSample* p1);
+        COutputQueue* queue,
+        IMediaSample* sample);
 
     [System.Runtime.CompilerServices.MethodImpl(System.Runtime.CompilerServices.MethodImplOptions.Unmanaged | System.Runtime.CompilerServices.MethodImplOptions.PreserveSig)]
     [System.Security.SuppressUnmanagedCodeSecurity()]
     public static unsafe extern void COutputQueue_NewSegment(
-        COutputQueue* p0,
-        long p1,
-        long p2,
-        double p3);
+        COutputQueue* queue,
+        long start,
+        long stop,
+        double rate);
 
     [System.Runtime.CompilerServices.MethodImpl(System.Runtime.CompilerServices.MethodImplOptions.Unmanaged | System.Runtime.CompilerServices.MethodImplOptions.PreserveSig)]
     [System.Security.SuppressUnmanagedCodeSecurity()]
     public static unsafe extern void StringBase_Xlen(
-        std._String_base* p0);
+        std._String_base* stringBase);
 
     [System.Runtime.CompilerServices.MethodImpl(System.Runtime.CompilerServices.MethodImplOptions.Unmanaged | System.Runtime.CompilerServices.MethodImplOptions.PreserveSig)]
     [System.Security.SuppressUnmanagedCodeSecurity()]
     public static unsafe extern void __CxxUnregisterExceptionObject(
-        void* p0,
-        int p1);
+        void* storage,
+        int rethrow);
 
     [System.Runtime.CompilerServices.MethodImpl(System.Runtime.CompilerServices.MethodImplOptions.Unmanaged | System.Runtime.CompilerServices.MethodImplOptions.PreserveSig)]
     [System.Security.SuppressUnmanagedCodeSecurity()]
     public static unsafe extern int __CxxRegisterExceptionObject(
-        void* p0,
-        void* p1);
+        void* exceptionPointers,
+        void* storage);
 
     [System.Runtime.CompilerServices.MethodImpl(System.Runtime.CompilerServices.MethodImplOptions.Unmanaged | System.Runtime.CompilerServices.MethodImplOptions.PreserveSig)]
     [System.Security.SuppressUnmanagedCodeSecurity()]
@@ -281,20 +281,20 @@ internal partial class Module
     [System.Runtime.CompilerServices.MethodImpl(System.Runtime.CompilerServices.MethodImplOptions.Unmanaged | System.Runtime.CompilerServices.MethodImplOptions.PreserveSig)]
     [System.Security.SuppressUnmanagedCodeSecurity()]
     public static unsafe extern int __CxxDetectRethrow(
-        void* p0);
+        void* exceptionPointers);
 
     [System.Runtime.CompilerServices.MethodImpl(System.Runtime.CompilerServices.MethodImplOptions.Unmanaged | System.Runtime.CompilerServices.MethodImplOptions.PreserveSig)]
     [System.Security.SuppressUnmanagedCodeSecurity()]
     public static unsafe extern int __CxxExceptionFilter(
-        void* p0,
-        void* p1,
-        int p2,
-        void* p3);
+        void* exceptionPointers,
+        void* type,
+        int adjectives,
+        void* buildObject);
 
     [System.Runtime.CompilerServices.MethodImpl(System.Runtime.CompilerServices.MethodImplOptions.Unmanaged | System.Runtime.CompilerServices.MethodImplOptions.PreserveSig)]
     [System.Security.SuppressUnmanagedCodeSecurity()]
     public static unsafe extern void StringBase_Xran(
-        std._String_base* p0);
+        std._String_base* stringBase);
 
     [System.Runtime.CompilerServices.MethodImpl(System.Runtime.CompilerServices.MethodImplOptions.Unmanaged | System.Runtime.CompilerServices.MethodImplOptions.PreserveSig)]
     [System.Security.SuppressUnmanagedCodeSecurity()]
@@ -303,164 +303,164 @@ internal partial class Module
     [System.Runtime.CompilerServices.MethodImpl(System.Runtime.CompilerServices.MethodImplOptions.Unmanaged | System.Runtime.CompilerServices.MethodImplOptions.PreserveSig)]
     [System.Security.SuppressUnmanagedCodeSecurity()]
     public static unsafe extern int RegCloseKey(
-        HKEY__* p0);
+        HKEY__* key);
 
     [System.Runtime.CompilerServices.MethodImpl(System.Runtime.CompilerServices.MethodImplOptions.Unmanaged | System.Runtime.CompilerServices.MethodImplOptions.PreserveSig)]
     [System.Security.SuppressUnmanagedCodeSecurity()]
     public static unsafe extern int RegOpenKeyExA(
-        HKEY__* p0,
-        sbyte* p1,
-        uint p2,
-        uint p3,
-        HKEY__** p4);
+        HKEY__* key,
+        sbyte* subKey,
+        uint options,
+        uint desiredAccess,
+        HKEY__** result);
 
     [System.Runtime.CompilerServices.MethodImpl(System.Runtime.CompilerServices.MethodImplOptions.Unmanaged | System.Runtime.CompilerServices.MethodImplOptions.PreserveSig)]
     [System.Security.SuppressUnmanagedCodeSecurity()]
     public static unsafe extern int RegSetValueExA(
-        HKEY__* p0,
-        sbyte* p1,
-        uint p2,
-        uint p3,
-        byte* p4,
-        uint p5);
+        HKEY__* key,
+        sbyte* valueName,
+        uint reserved,
+        uint type,
+        byte* data,
+        uint dataSize);
 
     [System.Runtime.CompilerServices.MethodImpl(System.Runtime.CompilerServices.MethodImplOptions.Unmanaged | System.Runtime.CompilerServices.MethodImplOptions.PreserveSig)]
     [System.Security.SuppressUnmanagedCodeSecurity()]
     public static unsafe extern int lstrlenA(
-        sbyte* p0);
+        sbyte* text);
 
     [System.Runtime.CompilerServices.MethodImpl(System.Runtime.CompilerServices.MethodImplOptions.Unmanaged | System.Runtime.CompilerServices.MethodImplOptions.PreserveSig)]
     [System.Security.SuppressUnmanagedCodeSecurity()]
     public static extern double ceil(
-        double p0);
+        double value);
 
     [System.Runtime.CompilerServices.MethodImpl(System.Runtime.CompilerServices.MethodImplOptions.Unmanaged | System.Runtime.CompilerServices.MethodImplOptions.PreserveSig)]
     [System.Security.SuppressUnmanagedCodeSecurity()]
     public static unsafe extern uint strlen(
-        sbyte* p0);
+        sbyte* text);
 
     [System.Runtime.CompilerServices.MethodImpl(System.Runtime.CompilerServices.MethodImplOptions.Unmanaged | System.Runtime.CompilerServices.MethodImplOptions.PreserveSig)]
     [System.Security.SuppressUnmanagedCodeSecurity()]
     public static extern int AMovieDllRegisterServer2(
-        int p0);
+        int registerServer);
 
     [System.Runtime.CompilerServices.MethodImpl(System.Runtime.CompilerServices.MethodImplOptions.Unmanaged | System.Runtime.CompilerServices.MethodImplOptions.PreserveSig)]
     [System.Security.SuppressUnmanagedCodeSecurity()]
     public static unsafe extern int DllEntryPoint(
-        HINSTANCE__* p0,
-        uint p1,
-        void* p2);
+        HINSTANCE__* instance,
+        uint reason,
+        void* reserved);
 
     [System.Runtime.CompilerServices.MethodImpl(System.Runtime.CompilerServices.MethodImplOptions.Unmanaged | System.Runtime.CompilerServices.MethodImplOptions.PreserveSig)]
     [System.Security.SuppressUnmanagedCodeSecurity()]
     public static unsafe extern int CBaseFilter_EnumPins(
-        CBaseFilter* p0,
-        IEnumPins** p1);
+        CBaseFilter* filter,
+        IEnumPins** enumerator);
 
     [System.Runtime.CompilerServices.MethodImpl(System.Runtime.CompilerServices.MethodImplOptions.Unmanaged | System.Runtime.CompilerServices.MethodImplOptions.PreserveSig)]
     [System.Security.SuppressUnmanagedCodeSecurity()]
     public static unsafe extern int CBaseFilter_Pause(
-        CBaseFilter* p0);
+        CBaseFilter* filter);
 
     [System.Runtime.CompilerServices.MethodImpl(System.Runtime.CompilerServices.MethodImplOptions.Unmanaged | System.Runtime.CompilerServices.MethodImplOptions.PreserveSig)]
     [System.Security.SuppressUnmanagedCodeSecurity()]
     public static unsafe extern int CBaseFilter_Stop(
-        CBaseFilter* p0);
+        CBaseFilter* filter);
 
     [System.Runtime.CompilerServices.MethodImpl(System.Runtime.CompilerServices.MethodImplOptions.Unmanaged | System.Runtime.CompilerServices.MethodImplOptions.PreserveSig)]
     [System.Security.SuppressUnmanagedCodeSecurity()]
     public static unsafe extern void* malloc(
-        uint p0);
+        uint size);
 
     [System.Runtime.CompilerServices.MethodImpl(System.Runtime.CompilerServices.MethodImplOptions.Unmanaged | System.Runtime.CompilerServices.MethodImplOptions.PreserveSig)]
     [System.Security.SuppressUnmanagedCodeSecurity()]
     public static unsafe extern int CopyRect(
-        tagRECT* p0,
-        tagRECT* p1);
+        tagRECT* destination,
+        tagRECT* source);
 
     [System.Runtime.CompilerServices.MethodImpl(System.Runtime.CompilerServices.MethodImplOptions.Unmanaged | System.Runtime.CompilerServices.MethodImplOptions.PreserveSig)]
     [System.Security.SuppressUnmanagedCodeSecurity()]
     public static unsafe extern int SetRect(
-        tagRECT* p0,
-        int p1,
-        int p2,
-        int p3,
-        int p4);
+        tagRECT* rect,
+        int left,
+        int top,
+        int right,
+        int bottom);
 
     [System.Runtime.CompilerServices.MethodImpl(System.Runtime.CompilerServices.MethodImplOptions.Unmanaged | System.Runtime.CompilerServices.MethodImplOptions.PreserveSig)]
     [System.Security.SuppressUnmanagedCodeSecurity()]
     public static unsafe extern byte* CMediaType_AllocFormatBuffer(
-        CMediaType* p0,
-        uint p1);
+        CMediaType* mediaType,
+        uint length);
 
     [System.Runtime.CompilerServices.MethodImpl(System.Runtime.CompilerServices.MethodImplOptions.Unmanaged | System.Runtime.CompilerServices.MethodImplOptions.PreserveSig)]
     [System.Security.SuppressUnmanagedCodeSecurity()]
     public static unsafe extern void CMediaType_SetSampleSize(
-        CMediaType* p0,
-        uint p1);
+        CMediaType* mediaType,
+        uint size);
 
     [System.Runtime.CompilerServices.MethodImpl(System.Runtime.CompilerServices.MethodImplOptions.Unmanaged | System.Runtime.CompilerServices.MethodImplOptions.PreserveSig)]
     [System.Security.SuppressUnmanagedCodeSecurity()]
     public static unsafe extern void CMediaType_SetTemporalCompression(
-        CMediaType* p0,
-        int p1);
+        CMediaType* mediaType,
+        int compressed);
 
     [System.Runtime.CompilerServices.MethodImpl(System.Runtime.CompilerServices.MethodImplOptions.Unmanaged | System.Runtime.CompilerServices.MethodImplOptions.PreserveSig)]
     [System.Security.SuppressUnmanagedCodeSecurity()]
     public static unsafe extern void CMediaType_SetType(
-        CMediaType* p0,
-        _GUID* p1);
+        CMediaType* mediaType,
+        _GUID* guid);
 
     [System.Runtime.CompilerServices.MethodImpl(System.Runtime.CompilerServices.MethodImplOptions.Unmanaged | System.Runtime.CompilerServices.MethodImplOptions.PreserveSig)]
     [System.Security.SuppressUnmanagedCodeSecurity()]
     public static unsafe extern void CMediaType_SetSubtype(
-        CMediaType* p0,
-        _GUID* p1);
+        CMediaType* mediaType,
+        _GUID* guid);
 
     [System.Runtime.CompilerServices.MethodImpl(System.Runtime.CompilerServices.MethodImplOptions.Unmanaged | System.Runtime.CompilerServices.MethodImplOptions.PreserveSig)]
     [System.Security.SuppressUnmanagedCodeSecurity()]
     public static unsafe extern void CMediaType_SetFormatType(
-        CMediaType* p0,
-        _GUID* p1);
+        CMediaType* mediaType,
+        _GUID* guid);
 
     [System.Runtime.CompilerServices.MethodImpl(System.Runtime.CompilerServices.MethodImplOptions.Unmanaged | System.Runtime.CompilerServices.MethodImplOptions.PreserveSig)]
     [System.Security.SuppressUnmanagedCodeSecurity()]
     public static unsafe extern void* NewArray(
-        uint p0);
+        uint size);
 
     [System.Runtime.CompilerServices.MethodImpl(System.Runtime.CompilerServices.MethodImplOptions.Unmanaged | System.Runtime.CompilerServices.MethodImplOptions.PreserveSig)]
     [System.Security.SuppressUnmanagedCodeSecurity()]
     public static unsafe extern void Exception_Destruct(
-        exception* p0);
+        exception* error);
 
     [System.Runtime.CompilerServices.MethodImpl(System.Runtime.CompilerServices.MethodImplOptions.Unmanaged | System.Runtime.CompilerServices.MethodImplOptions.PreserveSig)]
     [System.Security.SuppressUnmanagedCodeSecurity()]
     public static unsafe extern void CBaseFilter_Destruct(
-        CBaseFilter* p0);
+        CBaseFilter* filter);
 
     [System.Runtime.CompilerServices.MethodImpl(System.Runtime.CompilerServices.MethodImplOptions.Unmanaged | System.Runtime.CompilerServices.MethodImplOptions.PreserveSig)]
     [System.Runtime.CompilerServices.SpecialName()]
     [System.Security.SuppressUnmanagedCodeSecurity()]
     public static unsafe extern exception* Exception_Construct(
-        exception* p0,
-        exception* p1);
+        exception* error,
+        exception* source);
 
     [System.Runtime.CompilerServices.MethodImpl(System.Runtime.CompilerServices.MethodImplOptions.Unmanaged | System.Runtime.CompilerServices.MethodImplOptions.PreserveSig)]
     [System.Runtime.CompilerServices.SpecialName()]
     [System.Security.SuppressUnmanagedCodeSecurity()]
     public static unsafe extern exception* Exception_Construct(
-        exception* p0);
+        exception* error);
 
     [System.Runtime.CompilerServices.MethodImpl(System.Runtime.CompilerServices.MethodImplOptions.Unmanaged | System.Runtime.CompilerServices.MethodImplOptions.PreserveSig)]
     [System.Runtime.CompilerServices.SpecialName()]
     [System.Security.SuppressUnmanagedCodeSecurity()]
     public static unsafe extern CBaseFilter* CBaseFilter_Construct(
-        CBaseFilter* p0,
-        sbyte* p1,
-        IUnknown* p2,
-        CCritSec* p3,
-        _GUID* p4,
-        int* p5);
+        CBaseFilter* filter,
+        sbyte* name,
+        IUnknown* outer,
+        CCritSec* criticalSection,
+        _GUID* classId,
+        int* hr);
 
     [System.Runtime.CompilerServices.MethodImpl(System.Runtime.CompilerServices.MethodImplOptions.Unmanaged | System.Runtime.CompilerServices.MethodImplOptions.PreserveSig)]
     [System.Security.SuppressUnmanagedCodeSecurity()]
@@ -469,57 +469,57 @@ internal partial class Module
     [System.Runtime.CompilerServices.MethodImpl(System.Runtime.CompilerServices.MethodImplOptions.Unmanaged | System.Runtime.CompilerServices.MethodImplOptions.PreserveSig)]
     [System.Security.SuppressUnmanagedCodeSecurity()]
     public static unsafe extern int CloseHandle(
-        void* p0);
+        void* handle);
 
     [System.Runtime.CompilerServices.MethodImpl(System.Runtime.CompilerServices.MethodImplOptions.Unmanaged | System.Runtime.CompilerServices.MethodImplOptions.PreserveSig)]
     [System.Security.SuppressUnmanagedCodeSecurity()]
     public static unsafe extern uint WaitForSingleObject(
-        void* p0,
-        uint p1);
+        void* handle,
+        uint milliseconds);
 
     [System.Runtime.CompilerServices.MethodImpl(System.Runtime.CompilerServices.MethodImplOptions.Unmanaged | System.Runtime.CompilerServices.MethodImplOptions.PreserveSig)]
     [System.Security.SuppressUnmanagedCodeSecurity()]
     public static unsafe extern int CBaseInputPin_BreakConnect(
-        CBaseInputPin* p0);
+        CBaseInputPin* pin);
 
     [System.Runtime.CompilerServices.MethodImpl(System.Runtime.CompilerServices.MethodImplOptions.Unmanaged | System.Runtime.CompilerServices.MethodImplOptions.PreserveSig)]
     [System.Security.SuppressUnmanagedCodeSecurity()]
     public static unsafe extern int CBaseInputPin_CompleteConnect(
-        CBaseInputPin* p0);
+        CBaseInputPin* pin);
 
     [System.Runtime.CompilerServices.MethodImpl(System.Runtime.CompilerServices.MethodImplOptions.Unmanaged | System.Runtime.CompilerServices.MethodImplOptions.PreserveSig)]
     [System.Security.SuppressUnmanagedCodeSecurity()]
     public static unsafe extern int CBasePin_SetMediaType(
-        CBasePin* p0,
-        CMediaType* p1);
+        CBasePin* pin,
+        CMediaType* mediaType);
 
     [System.Runtime.CompilerServices.MethodImpl(System.Runtime.CompilerServices.MethodImplOptions.Unmanaged | System.Runtime.CompilerServices.MethodImplOptions.PreserveSig)]
     [System.Security.SuppressUnmanagedCodeSecurity()]
     public static unsafe extern int CBasePin_CheckConnect(
-        CBasePin* p0,
-        IPin* p1);
+        CBasePin* pin,
+        IPin* connector);
 
     [System.Runtime.CompilerServices.MethodImpl(System.Runtime.CompilerServices.MethodImplOptions.Unmanaged | System.Runtime.CompilerServices.MethodImplOptions.PreserveSig)]
     [System.Security.SuppressUnmanagedCodeSecurity()]
     public static unsafe extern uint CAMThread_CallWorker(
-        CAMThread* p0,
-        uint p1);
+        CAMThread* thread,
+        uint request);
 
     [System.Runtime.CompilerServices.MethodImpl(System.Runtime.CompilerServices.MethodImplOptions.Unmanaged | System.Runtime.CompilerServices.MethodImplOptions.PreserveSig)]
     [System.Security.SuppressUnmanagedCodeSecurity()]
     public static unsafe extern int CAMThread_Create(
-        CAMThread* p0);
+        CAMThread* thread);
 
     [System.Runtime.CompilerServices.MethodImpl(System.Runtime.CompilerServices.MethodImplOptions.Unmanaged | System.Runtime.CompilerServices.MethodImplOptions.PreserveSig)]
     [System.Security.SuppressUnmanagedCodeSecurity()]
     public static unsafe extern void CAMThread_Reply(
-        CAMThread* p0,
-        uint p1);
+        CAMThread* thread,
+        uint result);
 
     [System.Runtime.CompilerServices.MethodImpl(System.Runtime.CompilerServices.MethodImplOptions.Unmanaged | System.Runtime.CompilerServices.MethodImplOptions.PreserveSig)]
     [System.Security.SuppressUnmanagedCodeSecurity()]
     public static unsafe extern uint CAMThread_GetRequest(
-        CAMThread* p0);
+        CAMThread* thread);
 
     [System.Runtime.CompilerServices.MethodImpl(System.Runtime.CompilerServices.MethodImplOptions.Unmanaged | System.Runtime.CompilerServices.MethodImplOptions.PreserveSig)]
     [System.Security.SuppressUnmanagedCodeSecurity()]
@@ -528,47 +528,47 @@ internal partial class Module
     [System.Runtime.CompilerServices.MethodImpl(System.Runtime.CompilerServices.MethodImplOptions.Unmanaged | System.Runtime.CompilerServices.MethodImplOptions.PreserveSig)]
     [System.Security.SuppressUnmanagedCodeSecurity()]
     public static unsafe extern int CBaseInputPin_PassNotify(
-        CBaseInputPin* p0,
-        tagQuality* p1);
+        CBaseInputPin* pin,
+        tagQuality* quality);
 
     [System.Runtime.CompilerServices.MethodImpl(System.Runtime.CompilerServices.MethodImplOptions.Unmanaged | System.Runtime.CompilerServices.MethodImplOptions.PreserveSig)]
     [System.Security.SuppressUnmanagedCodeSecurity()]
     public static unsafe extern void CBaseInputPin_Destruct(
-        CBaseInputPin* p0);
+        CBaseInputPin* pin);
 
     [System.Runtime.CompilerServices.MethodImpl(System.Runtime.CompilerServices.MethodImplOptions.Unmanaged | System.Runtime.CompilerServices.MethodImplOptions.PreserveSig)]
     [System.Security.SuppressUnmanagedCodeSecurity()]
     public static unsafe extern void CAMThread_Destruct(
-        CAMThread* p0);
+        CAMThread* thread);
 
     [System.Runtime.CompilerServices.MethodImpl(System.Runtime.CompilerServices.MethodImplOptions.Unmanaged | System.Runtime.CompilerServices.MethodImplOptions.PreserveSig)]
     [System.Security.SuppressUnmanagedCodeSecurity()]
     public static unsafe extern int CBasePin_ReceiveConnection(
-        CBasePin* p0,
-        IPin* p1,
-        _AMMediaType* p2);
+        CBasePin* pin,
+        IPin* connector,
+        _AMMediaType* mediaType);
 
     [System.Runtime.CompilerServices.MethodImpl(System.Runtime.CompilerServices.MethodImplOptions.Unmanaged | System.Runtime.CompilerServices.MethodImplOptions.PreserveSig)]
     [System.Security.SuppressUnmanagedCodeSecurity()]
     public static unsafe extern int CBaseInputPin_CheckStreaming(
-        CBaseInputPin* p0);
+        CBaseInputPin* pin);
 
     [System.Runtime.CompilerServices.MethodImpl(System.Runtime.CompilerServices.MethodImplOptions.Unmanaged | System.Runtime.CompilerServices.MethodImplOptions.PreserveSig)]
     [System.Runtime.CompilerServices.SpecialName()]
     [System.Security.SuppressUnmanagedCodeSecurity()]
     public static unsafe extern CAMThread* CAMThread_Construct(
-        CAMThread* p0);
+        CAMThread* thread);
 
     [System.Runtime.CompilerServices.MethodImpl(System.Runtime.CompilerServices.MethodImplOptions.Unmanaged | System.Runtime.CompilerServices.MethodImplOptions.PreserveSig)]
     [System.Runtime.CompilerServices.SpecialName()]
     [System.Security.SuppressUnmanagedCodeSecurity()]
     public static unsafe extern CBaseInputPin* CBaseInputPin_Construct(
-        CBaseInputPin* p0,
-        sbyte* p1,
-        CBaseFilter* p2,
-        CCritSec* p3,
-        int* p4,
-        ushort* p5);
+        CBaseInputPin* pin,
+        sbyte* objectName,
+        CBaseFilter* filter,
+        CCritSec* criticalSection,
+        int* hr,
+        ushort* pinName);
 
     [System.Runtime.CompilerServices.MethodImpl(System.Runtime.CompilerServices.MethodImplOptions.Unmanaged | System.Runtime.CompilerServices.MethodImplOptions.PreserveSig)]
     [System.Security.SuppressUnmanagedCodeSecurity()]
@@ -577,72 +577,72 @@ internal partial class Module
     [System.Runtime.CompilerServices.MethodImpl(System.Runtime.CompilerServices.MethodImplOptions.Unmanaged | System.Runtime.CompilerServices.MethodImplOptions.PreserveSig)]
     [System.Security.SuppressUnmanagedCodeSecurity()]
     public static unsafe extern int CrtInitialize(
-        void* p0,
-        uint p1,
-        void* p2);
+        void* instance,
+        uint reason,
+        void* reserved);
 
     [System.Runtime.CompilerServices.MethodImpl(System.Runtime.CompilerServices.MethodImplOptions.Unmanaged | System.Runtime.CompilerServices.MethodImplOptions.PreserveSig)]
     [System.Security.SuppressUnmanagedCodeSecurity()]
     public static unsafe extern void CExpGolomb_LoadNextByte(
-        CExpGolomb* p0);
+        CExpGolomb* expGolomb);
 
     [System.Runtime.CompilerServices.MethodImpl(System.Runtime.CompilerServices.MethodImplOptions.Unmanaged | System.Runtime.CompilerServices.MethodImplOptions.PreserveSig)]
     [System.Security.SuppressUnmanagedCodeSecurity()]
     public static unsafe extern uint CExpGolomb_ReadBits(
-        CExpGolomb* p0,
-        byte p1);
+        CExpGolomb* expGolomb,
+        byte count);
 
     [System.Runtime.CompilerServices.MethodImpl(System.Runtime.CompilerServices.MethodImplOptions.Unmanaged | System.Runtime.CompilerServices.MethodImplOptions.PreserveSig)]
     [System.Security.SuppressUnmanagedCodeSecurity()]
     public static unsafe extern CSplitterFilter* CSplitterFilter_Construct(
-        CSplitterFilter* p0,
-        IUnknown* p1,
-        int* p2);
+        CSplitterFilter* filter,
+        IUnknown* outer,
+        int* hr);
 
     [System.Runtime.CompilerServices.MethodImpl(System.Runtime.CompilerServices.MethodImplOptions.Unmanaged | System.Runtime.CompilerServices.MethodImplOptions.PreserveSig)]
     [System.Security.SuppressUnmanagedCodeSecurity()]
     public static unsafe extern void CSplitterFilter_ParseFile(
-        CSplitterFilter* p0);
+        CSplitterFilter* filter);
 
     [System.Runtime.CompilerServices.MethodImpl(System.Runtime.CompilerServices.MethodImplOptions.Unmanaged | System.Runtime.CompilerServices.MethodImplOptions.PreserveSig)]
     [System.Security.SuppressUnmanagedCodeSecurity()]
     public static unsafe extern void CSplitterFilter_DeliverEndOfStream(
-        CSplitterFilter* p0);
+        CSplitterFilter* filter);
 
     [System.Runtime.CompilerServices.MethodImpl(System.Runtime.CompilerServices.MethodImplOptions.Unmanaged | System.Runtime.CompilerServices.MethodImplOptions.PreserveSig)]
     [System.Security.SuppressUnmanagedCodeSecurity()]
     public static unsafe extern void CSplitterInputPin_Exit(
-        CSplitterInputPin* p0);
+        CSplitterInputPin* pin);
 
     [System.Runtime.CompilerServices.MethodImpl(System.Runtime.CompilerServices.MethodImplOptions.Unmanaged | System.Runtime.CompilerServices.MethodImplOptions.PreserveSig)]
     [System.Security.SuppressUnmanagedCodeSecurity()]
     public static extern void AtlThrow(
-        int p0);
+        int hr);
 
     [System.Runtime.CompilerServices.MethodImpl(System.Runtime.CompilerServices.MethodImplOptions.Unmanaged | System.Runtime.CompilerServices.MethodImplOptions.PreserveSig)]
     [System.Security.SuppressUnmanagedCodeSecurity()]
     public static unsafe extern std.basic_string* String_Assign(
-        std.basic_string* p0,
-        sbyte* p1,
-        uint p2);
+        std.basic_string* text,
+        sbyte* source,
+        uint count);
 
     [System.Runtime.CompilerServices.MethodImpl(System.Runtime.CompilerServices.MethodImplOptions.Unmanaged | System.Runtime.CompilerServices.MethodImplOptions.PreserveSig)]
     [System.Security.SuppressUnmanagedCodeSecurity()]
     public static unsafe extern std.basic_string* String_Assign(
-        std.basic_string* p0,
-        std.basic_string* p1,
-        uint p2,
-        uint p3);
+        std.basic_string* text,
+        std.basic_string* source,
+        uint offset,
+        uint count);
 
     [System.Runtime.CompilerServices.MethodImpl(System.Runtime.CompilerServices.MethodImplOptions.Unmanaged | System.Runtime.CompilerServices.MethodImplOptions.PreserveSig)]
     [System.Security.SuppressUnmanagedCodeSecurity()]
     public static unsafe extern void UIntVector_Xlen(
-        std.UIntVector* p0);
+        std.UIntVector* vector);
 
     [System.Runtime.CompilerServices.MethodImpl(System.Runtime.CompilerServices.MethodImplOptions.Unmanaged | System.Runtime.CompilerServices.MethodImplOptions.PreserveSig)]
     [System.Security.SuppressUnmanagedCodeSecurity()]
     public static unsafe extern void ULongVector_Xlen(
-        std.ULongVector* p0);
+        std.ULongVector* vector);
 
     // Native global of the filter DLL: the buffer that decExpGol reads.
     public static unsafe byte* Buffer;
