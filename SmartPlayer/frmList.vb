@@ -36,10 +36,10 @@ Partial Public Class frmList
         Dim x As Integer
         Dim ret As Boolean
         dlgAdd.Filter = "All Supported files |*.mp4;*.qbx;*.aac;*.264;*.mpg;*.mp3;*.wav;*.wma;*.wmv;*.dat|QBox files (*.qbx)|*.qbx|AAC files (*.aac)|*.aac|H264 files (*.264)|*.264|MPEG 2 files (*.mpg)|*.mpg|MP3 files (*.mp3)|*.mp3|MP4 files (*.mp4)|*.mp4|WAV files (*.wav)|*.wav|WMA files (*.wma)|*.wma|WMV files (*.wmv)|*.wmv|DAT files (*.dat)|*.dat|All files (*.*)|*.*"
-        Dim returnString As System.Windows.Forms.DialogResult = dlgAdd.ShowDialog()
+        Dim result As System.Windows.Forms.DialogResult = dlgAdd.ShowDialog()
         Dim strTempFiles As String()
 
-        If returnString = Windows.Forms.DialogResult.OK Then
+        If result = Windows.Forms.DialogResult.OK Then
 
             filename = dlgAdd.FileNames               'array
 
@@ -99,9 +99,9 @@ Partial Public Class frmList
 
     Private Sub btnAdddirec_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnAdddirec.Click
         Dim ret As Boolean
-        Dim returnString As System.Windows.Forms.DialogResult = FolderBrowserDialog1.ShowDialog()
+        Dim result As System.Windows.Forms.DialogResult = FolderBrowserDialog1.ShowDialog()
 
-        If returnString = Windows.Forms.DialogResult.OK Then
+        If result = Windows.Forms.DialogResult.OK Then
             Try
                 Dim dir As IO.DirectoryInfo = New IO.DirectoryInfo(FolderBrowserDialog1.SelectedPath)
                 Dim dirsInDir As IO.DirectoryInfo()

@@ -3,7 +3,7 @@ Imports Microsoft.Win32
 Partial Public Class frmSetParam
     Inherits System.Windows.Forms.Form
 
-    Public Declare Function WriteDevice Lib "SmartCaptureAPI.dll" (ByVal iVal As Integer, ByVal byvaliNum As Integer) As Integer
+    Public Declare Function WriteDevice Lib "SmartCaptureAPI.dll" (ByVal iVal As Integer, ByVal iNum As Integer) As Integer
 
     Const GUIDSmartCapture As String = "{00873fdf-61a8-11d1-aa5e-00c04fb1728b}"
 
@@ -245,8 +245,8 @@ Partial Public Class frmSetParam
     ''             Encoding data includes Encoding Data, Audio BitRate, Video BitRate and GOP size.
     Private Function ApplyDeviceSettings() As Boolean
         Dim AudioBitRate, VideoBitRate As Integer
-        Dim TargetStopped As Boolean = False
-        Dim TargetStopped1 As Boolean = False
+        Dim PreviewStopped As Boolean = False
+        Dim RecordStopped As Boolean = False
 
         ' Validated before anything is stopped, so a refused value leaves preview and record running.
         If Not ValidateInputs() Then
@@ -256,15 +256,15 @@ Partial Public Class frmSetParam
         ' Preview and record state is read from the parent's button captions. Either one is
         ' stopped through its click handler before the device is closed.
         If (m_frmParent.btnPreview.Text = "Stop") Then
-            TargetStopped = True
+            PreviewStopped = True
             m_frmParent.btnPreview_Click(Nothing, EventArgs.Empty)
         End If
         If (m_frmParent.btnRecord.Text = "Stop") Then
-            TargetStopped1 = True
+            RecordStopped = True
             m_frmParent.btnRecord_Click(Nothing, EventArgs.Empty)
         End If
         ' Waits 2 s only when something was actually stopped.
-        If (TargetStopped Or TargetStopped1) Then
+        If (PreviewStopped Or RecordStopped) Then
             System.Threading.Thread.Sleep(2000)
         End If
         m_frmParent.CloseDevice()
@@ -348,9 +348,9 @@ Partial Public Class frmSetParam
         m_frmParent.param_VFrameRate = cmbVFrameRate.SelectedIndex
         m_frmParent.param_GOP = txtGOP.Text
         ' Restarts at most one. If both were running, only preview is restarted.
-        If (TargetStopped) Then
+        If (PreviewStopped) Then
             m_frmParent.btnPreview_Click(Nothing, EventArgs.Empty)
-        ElseIf (TargetStopped1) Then
+        ElseIf (RecordStopped) Then
             m_frmParent.btnRecord_Click(Nothing, EventArgs.Empty)
         End If
         Return True

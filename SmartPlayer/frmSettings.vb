@@ -14,7 +14,7 @@ Partial Public Class frmSettings
     Private Const CMD_SEND_BRIGHTNESS_VAL As Int32 = &H64000000
     Private Const CMD_SEND_CONTRAST_VAL As Int32 = &H65000000
     Private Const CMD_ENC_CFG_V_BITRATE As Int32 = &H16000000
-    Public Declare Function WriteDevice Lib "SmartCaptureAPI.dll" Alias "WriteDevice" (ByVal iVal As Int32, ByVal byvaliNum As Int32) As Int32
+    Public Declare Function WriteDevice Lib "SmartCaptureAPI.dll" Alias "WriteDevice" (ByVal iVal As Int32, ByVal iNum As Int32) As Int32
 
     Private Sub trkBright_Scroll(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles trkBright.Scroll
         Dim processtrkBright As Integer = trkBright.Value
